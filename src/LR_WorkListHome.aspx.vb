@@ -153,9 +153,9 @@ Partial Class LR_WorkListHome
         strNScodes = ""
 
         dtCounter = objLab.GetProcedureGroups(Request("Module"), Session("UserCode"))
-        If Not IsNothing(Session("PgCode")) Then
-            ' Quote characters are stripped from the stored codes before the list is compared
-            ' against them.
+        If Not IsNothing(Session("PgCode")) And Len(hdnNSCode.Value) = 0 Then
+            ' The stored codes seed a blank selection only. Quote characters are stripped from
+            ' them before the list is compared against them.
             hdnNSCode.Value = Session("PgCode").ToString.Replace("'", "")
         End If
         If dtCounter.Rows.Count > 0 Then

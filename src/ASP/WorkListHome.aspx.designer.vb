@@ -486,6 +486,7 @@ Public Class labresult_worklisthome_aspx
         Me.PLHlist = __ctrl
         __ctrl.TemplateControl = Me
         __ctrl.ID = "PLHlist"
+        __ctrl.EnableViewState = False
         Return __ctrl
     End Function
 
