@@ -5,6 +5,10 @@ set -eu
 cd "$(dirname "$0")"
 root=$PWD/src
 port=${PORT:-8080}
+# a site this script started before is ended first, by the ids it wrote
+[ -f /tmp/labresult-fastcgi.pid ] && kill "$(cat /tmp/labresult-fastcgi.pid)" 2>/dev/null || true
+[ -f /tmp/labresult-nginx.pid ] && kill "$(cat /tmp/labresult-nginx.pid)" 2>/dev/null || true
+sleep 1
 pg_ctlcluster 15 main status >/dev/null 2>&1 || pg_ctlcluster 15 main start
 # the page reads Server.MapPath("~") & "\html\": MONO_IOMAP lets those backslashes stand
 MONO_IOMAP=all nohup fastcgi-mono-server4 --applications=/:"$root" --socket=tcp:127.0.0.1:9000 >/tmp/labresult-fastcgi.log 2>&1 &

@@ -92,14 +92,15 @@ CREATE TABLE sample (                                   -- a collected sample
 );
 
 CREATE TABLE worklist (                                 -- a batch of work numbers
-    wlc_slno            varchar(20) PRIMARY KEY,
-    mh_code             varchar(10) NOT NULL,
+    wlc_slno            varchar(20),                        -- the hospital's serial of the year
+    mh_code             varchar(10),
     ou_code             varchar(10) NOT NULL,
     wlc_wgcode          varchar(10) NOT NULL REFERENCES m_workgroup,
     wlc_worklistnofrom  integer NOT NULL,
     wlc_worklistnoto    integer NOT NULL,
     wld_date            timestamp NOT NULL,
-    us_code             varchar(20)
+    us_code             varchar(20),
+    PRIMARY KEY (mh_code, wlc_slno)
 );
 
 CREATE TABLE test_status (                              -- one test of a bill line
@@ -112,11 +113,12 @@ CREATE TABLE test_status (                              -- one test of a bill li
     wg_code         varchar(10) NOT NULL REFERENCES m_workgroup,
     smc_slno        varchar(20) REFERENCES sample,
     tsc_worklistno  varchar(20),
-    wlc_slno        varchar(20) REFERENCES worklist,
+    wlc_slno        varchar(20),
     tsc_entered     varchar(1) NOT NULL DEFAULT 'N',    -- Y once the result is entered
     tsc_checked     varchar(1) NOT NULL DEFAULT 'N',    -- Y once it is verified
     tsc_result      varchar(200),
-    PRIMARY KEY (bmc_slno, bmc_cnt, tsc_pdcodesub)
+    PRIMARY KEY (bmc_slno, bmc_cnt, tsc_pdcodesub),
+    FOREIGN KEY (mh_code, wlc_slno) REFERENCES worklist
 );
 
 CREATE TABLE serial_no (                                -- yearly serials by type (WLG: work list batches)

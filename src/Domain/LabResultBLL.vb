@@ -21,7 +21,7 @@ Namespace Cylaza.Sysatro.CAS.Domain
 
         Private Const TEST_FROM As String = "FROM test_status t JOIN bill_master b ON b.bmc_slno = t.bmc_slno JOIN m_hospital h ON h.mh_code = t.mh_code " &
             "JOIN m_patient p ON p.pt_no = b.pt_no LEFT JOIN m_patienttype pty ON pty.pt_typecode = p.pt_typecode LEFT JOIN ip_admission ip ON ip.ip_no = b.ip_no " &
-            "JOIN m_procedure sd ON sd.pd_code = t.tsc_pdcodesub LEFT JOIN sample s ON s.smc_slno = t.smc_slno LEFT JOIN worklist wg ON wg.wlc_slno = t.wlc_slno " &
+            "JOIN m_procedure sd ON sd.pd_code = t.tsc_pdcodesub LEFT JOIN sample s ON s.smc_slno = t.smc_slno LEFT JOIN worklist wg ON wg.mh_code = t.mh_code AND wg.wlc_slno = t.wlc_slno " &
             "LEFT JOIN m_workgroup w ON w.wg_code = t.wg_code "
 
 #End Region
@@ -174,7 +174,7 @@ Namespace Cylaza.Sysatro.CAS.Domain
         Public Function GetBatchesForPrintSelection(ByVal strHoCode As String, ByVal dtFrom As Date, ByVal dtTo As Date, ByVal strWorkGroup As String, ByVal strTestCode As String, ByVal strSearchText As String) As DataTable
             Dim strSQL As String = "SELECT wg.wld_date, wg.wlc_slno, w.wgc_desc, wg.wlc_wgcode, string_agg(DISTINCT pg.pgc_desc, ', ') AS pgc_desc, string_agg(DISTINCT pg.pg_code, ',') AS pg_code, " &
                 "string_agg(DISTINCT sd.pdc_desc, ', ') AS testname, wg.wlc_worklistnofrom, wg.wlc_worklistnoto, u.usc_name, wg.us_code " &
-                "FROM worklist wg JOIN test_status t ON t.wlc_slno = wg.wlc_slno JOIN m_workgroup w ON w.wg_code = wg.wlc_wgcode JOIN m_procedure sd ON sd.pd_code = t.tsc_pdcodesub " &
+                "FROM worklist wg JOIN test_status t ON t.mh_code = wg.mh_code AND t.wlc_slno = wg.wlc_slno JOIN m_workgroup w ON w.wg_code = wg.wlc_wgcode JOIN m_procedure sd ON sd.pd_code = t.tsc_pdcodesub " &
                 "LEFT JOIN m_procgroup pg ON pg.pg_code = sd.pg_code LEFT JOIN m_user u ON u.us_code = wg.us_code " &
                 "WHERE wg.mh_code = @ho AND wg.wld_date >= @from AND wg.wld_date < @to AND wg.wlc_wgcode = @wg"
             Dim parameters As New List(Of NpgsqlParameter) From {New NpgsqlParameter("ho", strHoCode), New NpgsqlParameter("from", dtFrom.Date), New NpgsqlParameter("to", dtTo.Date.AddDays(1)), New NpgsqlParameter("wg", strWorkGroup)}
