@@ -24,6 +24,10 @@ Namespace Cylaza.Sysatro.CAS.Domain
             "JOIN m_procedure sd ON sd.pd_code = t.tsc_pdcodesub LEFT JOIN sample s ON s.smc_slno = t.smc_slno LEFT JOIN worklist wg ON wg.mh_code = t.mh_code AND wg.wlc_slno = t.wlc_slno " &
             "LEFT JOIN m_workgroup w ON w.wg_code = t.wg_code "
 
+        ''' <summary>The states that a result type (status list) or a count name (right panel) stands for.</summary>
+        Private Shared ReadOnly RESULT_STATES As New Dictionary(Of String, String) From {{"RP", "Result_Pending"}, {"VP", "Verification_Pending"}, {"VD", "Verified"},
+            {"ResultPending", "Result_Pending"}, {"VerificationPending", "Verification_Pending"}, {"Verified", "Verified"}}
+
 #End Region
 
 #Region "Settings and masters"
@@ -216,15 +220,7 @@ Namespace Cylaza.Sysatro.CAS.Domain
             Dim strWhere As String = LabFilter(parameters, strHoCode, strOutletCode, If(strStatusDate = "W", "wg.wld_date", "b.bmd_date"), dtFrom, dtTo) & " AND t.tsc_worklistno IS NOT NULL" &
                 CommonFilters(parameters, strWorkGroup, strIPOP, strProcedureGroups, strPatientType) &
                 SearchFilters(parameters, strWorkListNo, strSampleNo, strPatientName, strTest, strBillNo, strIPNo, strPatientNumber)
-            Select Case strResultType
-                Case "RP"
-                    strWhere &= " AND " & STATUS_RESULT & " = 'Result_Pending'"
-                Case "VP"
-                    strWhere &= " AND " & STATUS_RESULT & " = 'Verification_Pending'"
-                Case "VD"
-                    strWhere &= " AND " & STATUS_RESULT & " = 'Verified'"
-            End Select
-            Return TestList(strWhere & " ORDER BY t.smc_slno, t.tsc_worklistno", parameters)
+            Return TestList(strWhere & StateFilter(parameters, strResultType) & " ORDER BY t.smc_slno, t.tsc_worklistno", parameters)
         End Function
 
         ''' <summary>
@@ -265,16 +261,12 @@ Namespace Cylaza.Sysatro.CAS.Domain
             Dim parameters As New List(Of NpgsqlParameter)
             Dim strWhere As String = LabFilter(parameters, strHoCode, strOutletCode, "wg.wld_date", dtDay, dtDay)
             Select Case strBase
-                Case "ResultPending"
-                    strWhere &= " AND " & STATUS_RESULT & " = 'Result_Pending'"
-                Case "VerificationPending"
-                    strWhere &= " AND " & STATUS_RESULT & " = 'Verification_Pending'"
-                Case "Verified"
-                    strWhere &= " AND " & STATUS_RESULT & " = 'Verified'"
                 Case "IPs"
                     strWhere &= " AND b.bmc_ipop = 'I'"
                 Case "OPs"
                     strWhere &= " AND b.bmc_ipop = 'O'"
+                Case Else
+                    strWhere &= StateFilter(parameters, strBase)
             End Select
             Return Query("SELECT t.wg_code AS ""Work Group Code"", w.wgc_desc AS ""Work Group Name"", t.tsc_worklistno AS ""Worklist No"", h.mhc_alias AS ""Clinic"", " &
                          "t.smc_slno AS ""Sample No"", b.bm_no AS ""Bill No"", to_char(b.bmd_date, 'DD/MM/YYYY HH12:MI AM') AS ""Bill Date"", b.pt_no AS ""Patient No"", " &
@@ -305,6 +297,15 @@ Namespace Cylaza.Sysatro.CAS.Domain
         Private Function LabFilter(ByVal parameters As List(Of NpgsqlParameter), ByVal strHoCode As String, ByVal strOutletCode As String, ByVal strDateColumn As String, ByVal dtFrom As Date, ByVal dtTo As Date) As String
             parameters.AddRange({New NpgsqlParameter("ho", strHoCode), New NpgsqlParameter("ou", strOutletCode), New NpgsqlParameter("from", dtFrom.Date), New NpgsqlParameter("to", dtTo.Date.AddDays(1))})
             Return "WHERE t.mh_code = @ho AND t.ou_code = @ou AND " & strDateColumn & " >= @from AND " & strDateColumn & " < @to"
+        End Function
+
+        ''' <summary>
+        ''' The tests in the state that strName stands for (RESULT_STATES); any other name leaves them all.
+        ''' </summary>
+        Private Function StateFilter(ByVal parameters As List(Of NpgsqlParameter), ByVal strName As String) As String
+            If Not RESULT_STATES.ContainsKey(Convert.ToString(strName)) Then Return ""
+            parameters.Add(New NpgsqlParameter("state", RESULT_STATES(strName)))
+            Return " AND " & STATUS_RESULT & " = @state"
         End Function
 
         ''' <summary>
