@@ -49,7 +49,10 @@ Public Class Lab
                             Optional ByVal strName As String = "PATIENT") As String
         intCount += 1
         Dim strKey As String = Ho & "-" & intCount.ToString
-        Dim strPatient As String = objRandom.Next(100000000, 999999999).ToString.PadLeft(10, "0"c)
+        Dim strPatient As String
+        SyncLock objRandom
+            strPatient = objRandom.Next(100000000, 999999999).ToString.PadLeft(10, "0"c)
+        End SyncLock
         Execute("INSERT INTO m_patient VALUES (@pt, @name, 'F', 40, @h, @vip);" &
                 "INSERT INTO ip_admission SELECT @key, @pt, 'B1', 'WARD 1' WHERE @ipop = 'I';" &
                 "INSERT INTO bill_master VALUES (@key, @h, 'L', @key, @billdate, @ipop, @pt, CASE WHEN @ipop = 'I' THEN @key END, @seq, @emergency);" &
