@@ -33,23 +33,13 @@ Namespace Cylaza.Sysatro.CAS.Domain
 #Region "Settings and masters"
 
         Public Function GetLabBackdaysParameter(ByVal strHoCode As String) As Integer
-            Try
-                Dim dt As DataTable = objDB.GetDataTable("SELECT mhn_labbackdays FROM m_hospital WHERE mh_code = @ho", New NpgsqlParameter("ho", strHoCode))
-                If dt.Rows.Count > 0 Then Return CInt(dt.Rows(0)("mhn_labbackdays"))
-            Catch ex As Exception
-                objDB.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message, ex, "", "")
-            End Try
-            Return 0
+            Dim dt As DataTable = Query("SELECT mhn_labbackdays FROM m_hospital WHERE mh_code = @ho", New NpgsqlParameter("ho", strHoCode))
+            Return If(dt.Rows.Count > 0, CInt(dt.Rows(0)("mhn_labbackdays")), 0)
         End Function
 
         Public Function GetLabnameFRMcode(ByVal strHoCode As String, ByVal strOutletCode As String) As String
-            Try
-                Dim dt As DataTable = objDB.GetDataTable("SELECT ouc_name FROM m_outlet WHERE mh_code = @ho AND ou_code = @ou", New NpgsqlParameter("ho", strHoCode), New NpgsqlParameter("ou", strOutletCode))
-                If dt.Rows.Count > 0 Then Return dt.Rows(0)("ouc_name").ToString
-            Catch ex As Exception
-                objDB.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message, ex, "", "")
-            End Try
-            Return ""
+            Dim dt As DataTable = Query("SELECT ouc_name FROM m_outlet WHERE mh_code = @ho AND ou_code = @ou", New NpgsqlParameter("ho", strHoCode), New NpgsqlParameter("ou", strOutletCode))
+            Return If(dt.Rows.Count > 0, dt.Rows(0)("ouc_name").ToString, "")
         End Function
 
         ''' <summary>
