@@ -100,7 +100,7 @@ Partial Public Class LR_WorkListHome
                 sbHtml.AppendLine("<th>IP No</th>")
                 sbHtml.AppendLine("<th>Test</th>")
                 sbHtml.AppendLine("<th>Status</th>")
-                sbHtml.AppendLine("<tr>")
+                sbHtml.AppendLine("</tr>")
                 Dim i As Integer
                 For i = 0 To dt.Rows.Count - 1 Step 1
                     sbHtml.AppendLine("<tr>")
@@ -136,7 +136,7 @@ Partial Public Class LR_WorkListHome
                         sbHtml.AppendLine("<td style='border-top:1px solid silver'></td>")
                     End If
                     If Not IsDBNull(dt.Rows(i)("ptc_name")) Then
-                        sbHtml.AppendLine("<td style='border-top:1px solid silver'>" & dt.Rows(i)("ptc_name") & "</td>")
+                        sbHtml.AppendLine("<td style='border-top:1px solid silver'>" & HttpUtility.HtmlEncode(dt.Rows(i)("ptc_name")) & "</td>")
                     Else
                         sbHtml.AppendLine("<td style='border-top:1px solid silver'></td>")
                     End If
@@ -156,7 +156,7 @@ Partial Public Class LR_WorkListHome
                         sbHtml.AppendLine("<td style='border-top:1px solid silver'></td>")
                     End If
                     If Not IsDBNull(dt.Rows(i)("pdc_desc")) Then
-                        sbHtml.AppendLine("<td style='border-top:1px solid silver'>" & dt.Rows(i)("pdc_desc") & "</td>")
+                        sbHtml.AppendLine("<td style='border-top:1px solid silver'>" & HttpUtility.HtmlEncode(dt.Rows(i)("pdc_desc")) & "</td>")
                     Else
                         sbHtml.AppendLine("<td style='border-top:1px solid silver'></td>")
                     End If
@@ -165,7 +165,7 @@ Partial Public Class LR_WorkListHome
                     Else
                         sbHtml.AppendLine("<td style='border-top:1px solid silver'></td>")
                     End If
-                    sbHtml.AppendLine("<tr>")
+                    sbHtml.AppendLine("</tr>")
                 Next
 
             Else
@@ -326,7 +326,7 @@ Partial Public Class LR_WorkListHome
         Dim rows As New Dictionary(Of String, Object)
         dt.TableName = "RsltTable"
 
-        Dim resultRows(dt.Rows.Count) As Object
+        Dim resultRows(dt.Rows.Count - 1) As Object
         Dim i As Integer
         For i = 0 To dt.Rows.Count - 1
             resultRows(i) = dt.Rows(i).ItemArray

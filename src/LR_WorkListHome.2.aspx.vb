@@ -148,6 +148,7 @@ Partial Public Class LR_WorkListHome
             End If
         Catch ex As Exception
             objGenFun.AddToLogFile("Method : " & System.Reflection.MethodInfo.GetCurrentMethod().Name() & " , Exception: " & ex.Message() & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            Return "F"
         Finally
 
         End Try

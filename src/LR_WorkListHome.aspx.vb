@@ -165,9 +165,9 @@ Partial Class LR_WorkListHome
             ' order, and data-Nscode carries each row's code.
             For Each dr As DataRow In dtCounter.Select("", "PGC_DESC")
                 If hdnNSCode.Value <> "" Then
-                    ' A row counts as selected when its code appears anywhere in the
-                    ' comma-separated text held in hdnNSCode.
-                    If hdnNSCode.Value.Contains(dr("PG_CODE").ToString) Then
+                    ' A row counts as selected when its code is one of the comma-separated
+                    ' codes held in hdnNSCode.
+                    If hdnNSCode.Value.Split(","c).Select(Function(s) s.Trim).Contains(dr("PG_CODE").ToString) Then
                         strActive = " class='Active' "
                         strChecked = " checked='checked' "
                         strNScodes = strNScodes & dr("PG_CODE") & ","

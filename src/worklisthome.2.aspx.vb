@@ -67,6 +67,7 @@ Partial Class LR_WorkListHome
             strBlankHTML = strBlankHTML.Replace("[WorkGroup]", Server.HtmlEncode(hdnSTRWorkGroup.Value))
 
             Dim prevWorkNo As String = ""
+            Dim sampleSlNo As Integer = 0
             dtWorkListDetl.Clear()
             dtWorkListDetl = BLLobj.GetWorkListPrintingMatter(CStr(Session("HoCode")), CStr(Session("OutletCode")), hdnSelectedPrintingNums.Value.Trim, hdnTestCode.Value.Trim)
             WorkListSampleHTML.AppendLine("<div style='overflow-y: auto;'><table cellspacing='0'  class='TableData' style='width:100%;'>")
@@ -83,12 +84,13 @@ Partial Class LR_WorkListHome
                 WorkListSampleHTML.AppendLine("<th>Bed/Ward</th>")
                 WorkListSampleHTML.AppendLine("<th>Priority </th>")
                 WorkListSampleHTML.AppendLine("<th>Test</th>")
-                WorkListSampleHTML.AppendLine("<tr>")
+                WorkListSampleHTML.AppendLine("</tr>")
                 For rowIndex As Integer = 0 To dtWorkListDetl.Rows.Count - 1
 
                     WorkListSampleHTML.AppendLine("<tr>")
                     If prevWorkNo.ToLower <> dtWorkListDetl.Rows(rowIndex)("smc_slno").ToString.Trim.ToLower Then
-                        WorkListSampleHTML.AppendLine("<td style='border-top:1px solid silver'>" & CStr(rowIndex + 1) & "</td>")
+                        sampleSlNo += 1
+                        WorkListSampleHTML.AppendLine("<td style='border-top:1px solid silver'>" & CStr(sampleSlNo) & "</td>")
                         If IsDBNull(dtWorkListDetl.Rows(rowIndex)("tsc_worklistno")) = False Then
                             WorkListSampleHTML.AppendLine("<td style='border-top:1px solid silver'>" & dtWorkListDetl.Rows(rowIndex)("tsc_worklistno") & "</td>")
                         Else
@@ -112,7 +114,7 @@ Partial Class LR_WorkListHome
                             WorkListSampleHTML.AppendLine("<td style='border-top:1px solid silver'></td>")
                         End If
                         If IsDBNull(dtWorkListDetl.Rows(rowIndex)("ptc_name")) = False Then
-                            WorkListSampleHTML.AppendLine("<td style='border-top:1px solid silver; word-wrap:break-word;width:120px;'>" & dtWorkListDetl.Rows(rowIndex)("ptc_name") & "</td>")
+                            WorkListSampleHTML.AppendLine("<td style='border-top:1px solid silver; word-wrap:break-word;width:120px;'>" & Server.HtmlEncode(dtWorkListDetl.Rows(rowIndex)("ptc_name")) & "</td>")
                         Else
                             WorkListSampleHTML.AppendLine("<td style='border-top:1px solid silver'></td>")
                         End If
@@ -164,7 +166,7 @@ Partial Class LR_WorkListHome
                         End If
                         WorkListSampleHTML.AppendLine("</td>")
                         If IsDBNull(dtWorkListDetl.Rows(rowIndex)("pdc_desc")) = False Then
-                            WorkListSampleHTML.AppendLine("<td style='border-top:1px solid silver; word-wrap:break-word;width:300px;'>" & dtWorkListDetl.Rows(rowIndex)("pdc_desc") & "</td>")
+                            WorkListSampleHTML.AppendLine("<td style='border-top:1px solid silver; word-wrap:break-word;width:300px;'>" & Server.HtmlEncode(dtWorkListDetl.Rows(rowIndex)("pdc_desc")) & "</td>")
                         Else
                             WorkListSampleHTML.AppendLine("<td style='border-top:1px solid silver'></td>")
                         End If
@@ -180,12 +182,12 @@ Partial Class LR_WorkListHome
                         WorkListSampleHTML.AppendLine("<td style='border-top:0px'></td>")
                         WorkListSampleHTML.AppendLine("<td style='border-top:0px'></td>")
                         If IsDBNull(dtWorkListDetl.Rows(rowIndex)("pdc_desc")) = False Then
-                            WorkListSampleHTML.AppendLine("<td style='border-top:0px; word-wrap:break-word;width:300px;'>" & dtWorkListDetl.Rows(rowIndex)("pdc_desc") & "</td>")
+                            WorkListSampleHTML.AppendLine("<td style='border-top:0px; word-wrap:break-word;width:300px;'>" & Server.HtmlEncode(dtWorkListDetl.Rows(rowIndex)("pdc_desc")) & "</td>")
                         Else
                             WorkListSampleHTML.AppendLine("<td style='border-top:0px'></td>")
                         End If
                     End If
-                    WorkListSampleHTML.AppendLine("<tr>")
+                    WorkListSampleHTML.AppendLine("</tr>")
                 Next
             Else
                 WorkListSampleHTML.AppendLine("<tr><td>No Data Found</td></tr>")
@@ -229,6 +231,7 @@ Partial Class LR_WorkListHome
         Catch ex As Exception
             objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & _
                                      " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            showThisMessageAsError(ex.Message, True)
         End Try
     End Sub
 

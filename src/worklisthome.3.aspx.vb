@@ -214,6 +214,7 @@ Partial Class LR_WorkListHome
                                 newTbleCell.Text = Left(newTbleCell.Text, 15).Trim + "..."
                                 newTbleCell.Attributes.Add("title", ResRow("ptc_name").ToString())
                             End If
+                            newTbleCell.Text = HttpUtility.HtmlEncode(newTbleCell.Text)
                           
                         Else
                             newTbleCell.Text = ""
@@ -225,7 +226,7 @@ Partial Class LR_WorkListHome
 
                         newTbleCell = New TableCell
                         If Not IsDBNull(ResRow("pdc_desc")) Then
-                            newTbleCell.Text = ResRow("pdc_desc").ToString()
+                            newTbleCell.Text = HttpUtility.HtmlEncode(ResRow("pdc_desc").ToString())
                         Else
                             newTbleCell.Text = ""
                         End If
@@ -233,7 +234,7 @@ Partial Class LR_WorkListHome
 
                         newTbleCell = New TableCell
                         If Not IsDBNull(ResRow("result")) Then
-                            newTbleCell.Text = ResRow("result").ToString()
+                            newTbleCell.Text = HttpUtility.HtmlEncode(ResRow("result").ToString())
                         Else
                             newTbleCell.Text = ""
                         End If
@@ -262,6 +263,7 @@ Partial Class LR_WorkListHome
                             newTbleCell.Text = ""
                         End If
                         newTblerow.Cells.Add(newTbleCell)
+                        newLegend = ""
                         If Not IsDBNull(ResRow("BMC_IPOP")) Then
                             If ResRow("BMC_IPOP").ToString().Trim.ToUpper() = "O" Then
                                 newLegend = "<div title='Out Patient' class='OP Legend '>OP</div>"
@@ -315,7 +317,7 @@ Partial Class LR_WorkListHome
 
                         If Len(Strstatus) > 0 And Len(Strstatus_Desc) > 0 Then
 
-                            newResultLegend = "<div style='background-color:" & Strstatus_Color & ";margin-left: 2px;' data-MainSubPdCode='" & ResRow("tsc_pdcodesub").ToString() & "' data-MainPdCode='" & ResRow("pd_code").ToString() & "' data-bmcSlno='" & ResRow("bmc_slno").ToString() & "' title='" & Strstatus_Desc & "' class='Reserved Legend " & new_newLegend & "'>" & Strstatus & "</div>"
+                            newResultLegend = "<div style='background-color:" & Strstatus_Color & ";margin-left: 2px;' data-MainSubPdCode='" & HttpUtility.HtmlEncode(ResRow("tsc_pdcodesub").ToString()) & "' data-MainPdCode='" & HttpUtility.HtmlEncode(ResRow("pd_code").ToString()) & "' data-bmcSlno='" & HttpUtility.HtmlEncode(ResRow("bmc_slno").ToString()) & "' title='" & Strstatus_Desc & "' class='Reserved Legend " & new_newLegend & "'>" & Strstatus & "</div>"
                         End If
 
                         newTbleCell = New TableCell
@@ -502,6 +504,7 @@ Partial Class LR_WorkListHome
                                 newTbleCell.Text = Left(newTbleCell.Text, 15).Trim + "..."
                                 newTbleCell.Attributes.Add("title", ResRow("ptc_name").ToString())
                             End If
+                            newTbleCell.Text = HttpUtility.HtmlEncode(newTbleCell.Text)
                         Else
                             newTbleCell.Text = ""
                         End If
@@ -513,7 +516,7 @@ Partial Class LR_WorkListHome
 
                         newTbleCell = New TableCell
                         If Not IsDBNull(ResRow("pdc_desc")) Then
-                            newTbleCell.Text = ResRow("pdc_desc").ToString()
+                            newTbleCell.Text = HttpUtility.HtmlEncode(ResRow("pdc_desc").ToString())
                         Else
                             newTbleCell.Text = ""
                         End If
@@ -543,6 +546,7 @@ Partial Class LR_WorkListHome
                             newTbleCell.Text = ""
                         End If
                         newTblerow.Cells.Add(newTbleCell)
+                        newLegend = ""
                         If Not IsDBNull(ResRow("BMC_IPOP")) Then
                             If ResRow("BMC_IPOP").ToString().Trim.ToUpper() = "O" Then
                                 newLegend = "<div title='Out Patient' class='OP Legend'>OP</div>"
@@ -782,6 +786,7 @@ Partial Class LR_WorkListHome
                                 newTbleCell.Text = Left(newTbleCell.Text, 15).Trim + "..."
                                 newTbleCell.Attributes.Add("title", ResRow("ptc_name").ToString())
                             End If
+                            newTbleCell.Text = HttpUtility.HtmlEncode(newTbleCell.Text)
                         Else
                             newTbleCell.Text = ""
                         End If
@@ -793,7 +798,7 @@ Partial Class LR_WorkListHome
 
                         newTbleCell = New TableCell
                         If Not IsDBNull(ResRow("pdc_desc")) Then
-                            newTbleCell.Text = ResRow("pdc_desc").ToString()
+                            newTbleCell.Text = HttpUtility.HtmlEncode(ResRow("pdc_desc").ToString())
                         Else
                             newTbleCell.Text = ""
                         End If
@@ -822,6 +827,7 @@ Partial Class LR_WorkListHome
                             newTbleCell.Text = ""
                         End If
                         newTblerow.Cells.Add(newTbleCell)
+                        newLegend = ""
                         If Not IsDBNull(ResRow("BMC_IPOP")) Then
                             If ResRow("BMC_IPOP").ToString().Trim.ToUpper() = "O" Then
                                 newLegend = "<div title='Out Patient' class='OP Legend'>OP</div>"

@@ -282,6 +282,7 @@ Partial Class LR_WorkListHome
                             objCELL.Text = Left(objCELL.Text, 15).Trim & "..."
                             objCELL.Attributes.Add("title", dr("ptc_name").ToString)
                         End If
+                        objCELL.Text = HttpUtility.HtmlEncode(objCELL.Text)
                     Else
                         objCELL.Text = ""
                     End If
@@ -311,6 +312,7 @@ Partial Class LR_WorkListHome
                             objCELL.Text = Left(objCELL.Text, 20).Trim & "..."
                             objCELL.Attributes.Add("title", dr("pdc_desc").ToString)
                         End If
+                        objCELL.Text = HttpUtility.HtmlEncode(objCELL.Text)
                     Else
                         objCELL.Text = ""
                     End If

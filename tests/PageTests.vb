@@ -82,14 +82,14 @@ Public Class PageTests
 
     <Fact>
     Public Sub WorkListListsAcceptedTestsWithoutNumber()
-        objLab.AddTest(strName:="ANNA", strIPOP:="I", strVip:="VIP")
+        objLab.AddTest(strName:="ANNA <TWIN A>", strIPOP:="I", strVip:="VIP")
         objLab.AddTest(blnAccepted:=False)
         objLab.AddTest(strWorkNo:="BC1")
         objLab.AddTest(strWg:="H")
         Dim site As Site = OpenSignedIn()
         site.PostBack("BTNprocessSearch")
         Assert.Equal(1, site.Count("id=""chkrow"))
-        Assert.Contains(">ANNA<", site.Html)
+        Assert.Contains(">ANNA &lt;TWIN A&gt;<", site.Html)
         Assert.Equal("1", site.Label("LBLtests"))
         Assert.Equal("1", site.Label("LBLopS"))
         Assert.Equal("1", site.Label("LBLresultVerified"))
@@ -116,6 +116,10 @@ Public Class PageTests
         Assert.Equal(objLab.Ho & "E", site.Field("hdnNSCode"))
         site.PostBack("BTNprocessSearch")
         Assert.Equal(1, site.Count("id=""chkrow"))
+        Lab.Execute("INSERT INTO m_procgroup VALUES (@h || 'CE', 'CHEMISTRY EXTRA'); INSERT INTO m_userprocgroup VALUES (@h || 'U', @h || 'CE')", "h", objLab.Ho)
+        site.PostBack("BTNprocessSearch", "hdnNSCode", objLab.Ho & "CE")
+        Assert.Matches("data-Nscode=" & objLab.Ho & "CE><a[^>]*class='Active'", site.Html)
+        Assert.DoesNotMatch("data-Nscode=" & objLab.Ho & "C><a[^>]*class='Active'", site.Html)
     End Sub
 
     <Fact>
@@ -195,14 +199,14 @@ Public Class PageTests
 
     <Fact>
     Public Sub SheetPrintsTheTestsOfTheChosenBatches()
-        Dim strBatch As String = objLab.AddTest(strWorkNo:="BC1", strName:="ANNA")
+        Dim strBatch As String = objLab.AddTest(strWorkNo:="BC1", strName:="ANNA <TWIN A>")
         objLab.AddTest(strWorkNo:="BC2", strName:="OTHER")
         Dim site As Site = OpenSignedIn()
         site.PostBack("BTNPrint")
         site.PostBack("BTNsheetProcess", "hdnSelectedPrintingNums", strBatch)
         Assert.Contains("<b>Work Number List</b>", site.Html)
         Assert.Contains("Test Hospital " & objLab.Ho, site.Html)
-        Assert.Contains(">ANNA<", site.Html)
+        Assert.Contains(">ANNA &lt;TWIN A&gt;<", site.Html)
         Assert.DoesNotContain(">OTHER<", site.Html)
         site.PostBack("BTNsheetProcess", "hdnSelectedPrintingNums", "")
         Assert.Contains("ShowError('Info','Printing batches not found');", site.Html)
@@ -214,7 +218,7 @@ Public Class PageTests
 
     <Fact>
     Public Sub StatusViewShowsEachTestState()
-        objLab.AddTest(strWorkNo:="BC1")
+        objLab.AddTest(strWorkNo:="BC1", strName:="LEE <TWIN A>")
         objLab.AddTest(strWorkNo:="BC2", strEntered:="Y")
         objLab.AddTest(strWorkNo:="BC3", strEntered:="Y", strChecked:="Y")
         objLab.AddTest(blnAccepted:=False, strName:="NOT ACCEPTED")
@@ -224,6 +228,7 @@ Public Class PageTests
         Assert.Equal(3, site.Count("data-MainSubPdCode="))
         Assert.Equal({"1", "1", "1"}, {site.Label("LBLresultPending"), site.Label("LBLresultNotVerified"), site.Label("LBLresultVerified")})
         Assert.Equal(1, site.Count("title='Verification Pending' class='Reserved Legend '>VP<"))
+        Assert.Contains(">LEE &lt;TWIN A&gt;<", site.Html)
         site.PostBack("btnSamplePendForAcceptence")
         Assert.Contains(">NOT ACCEPTED<", site.Html)
         Assert.DoesNotContain(">NOT NUMBERED<", site.Html)
@@ -254,13 +259,14 @@ Public Class PageTests
 
     <Fact>
     Public Sub StatusPrintListsTheStatusWithTheLabName()
-        objLab.AddTest(strWorkNo:="BC1", strEntered:="Y")
+        objLab.AddTest(strWorkNo:="BC1", strEntered:="Y", strName:="LEE <TWIN A>")
         Dim site As Site = OpenSignedIn()
         site.PostBack("BTNViewStatus")
         site.PostBack("BTNsheetProcess")
         Assert.Contains("<b>Status List</b>", site.Html)
         Assert.Contains("Laboratory : Lab " & objLab.Ho, site.Html)
         Assert.Contains(">Verification Pending<", site.Html)
+        Assert.Contains(">LEE &lt;TWIN A&gt;<", site.Html)
     End Sub
 
 #End Region
@@ -299,7 +305,7 @@ Public Class PageTests
         dt.Columns.Add("Name", GetType(String))
         dt.Rows.Add(1, "a")
         dt.Rows.Add(2, "b")
-        Assert.Equal("{""RsltTable"":[[1,""a""],[2,""b""],null]}", ASP.labresult_worklisthome_aspx.DataSetToJSON(dt))
+        Assert.Equal("{""RsltTable"":[[1,""a""],[2,""b""]]}", ASP.labresult_worklisthome_aspx.DataSetToJSON(dt))
     End Sub
 
 #End Region
