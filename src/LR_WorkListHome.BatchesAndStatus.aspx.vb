@@ -40,7 +40,7 @@ Partial Public Class LR_WorkListHome
             If hdnSTRWorkGroup.Value.Trim() = "" Or hdnWorkGroup.Value.Trim() = "" Then
                 showThisMessageAsError("Work Group cannot be blank!", True)
                 RunScript("$('#txtWorkGroup').focus();", True)
-                hideUnNcessaryInfo()
+                hideUnnecessaryInfo()
                 LBLtests.Text = CStr(0)
                 RunScript("$('span[id*=LBLtests').parent().closest('div').next().text('Batch(es) to Print');", False)
                 Exit Sub
@@ -375,7 +375,7 @@ Partial Public Class LR_WorkListHome
                 LBLprintRowStatus.Text = ""
                 showThisMessageAsError("No data exists in specified date range!", True)
             End If
-            hideUnNcessaryInfo()
+            hideUnnecessaryInfo()
             LBLselectedCNT.Text = ""
             LBLstatus.Text = ""
             LBLselectedCNT.Visible = False

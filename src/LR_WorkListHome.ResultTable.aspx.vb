@@ -29,7 +29,7 @@ Partial Class LR_WorkListHome
                 showThisMessageAsError("Date range cannot be blank!", True)
                 PLHlist.Controls.Clear()
                 RunScript("disableButtons();", False)
-                RightSummaryBasedModifiedCode(0, 0, 0, 0, 0, 0, 0, 0, "DisplayWorkList")
+                FillRightSummary(0, 0, 0, 0, 0, 0, 0, 0, "DisplayWorkList")
 
                 Exit Sub
             End If
@@ -40,7 +40,7 @@ Partial Class LR_WorkListHome
 
                 PLHlist.Controls.Clear()
                 RunScript("disableButtons();", False)
-                RightSummaryBasedModifiedCode(0, 0, 0, 0, 0, 0, 0, 0, "DisplayWorkList")
+                FillRightSummary(0, 0, 0, 0, 0, 0, 0, 0, "DisplayWorkList")
                 Exit Sub
             End If
 
@@ -667,7 +667,7 @@ Partial Class LR_WorkListHome
                     showThisMessageAsError("Error ....", False)
                 End If
                 RunScript("$('#BTNFinalPrint').hide();", True)
-                PedAcceptence()
+                SamplePendForAcceptence()
             ElseIf hidType.Value.Trim() = "WP" Then  'PENDING FOR WORK LIST GENERATING
                 ResultTable = patbll.GetSamplePendingForAcceptenceDetls(Session("HoCode"), Session("OutletCode"), dtfromDate, dtToDate, hdnWorkGroup.Value.Trim(), hdnIPOPtype.Value.Trim(), hdnResultType.Value.Trim(), hdnStatusDate.Value.Trim(), hdnNSCode.Value.Trim(), hdnPatientType.Value.Trim(), _
                                                                                 srchWorklistNo, srchSampleNo, srchpatientName, srchTest, srchBillNo, srchIPNo, "WP", patientNumber)

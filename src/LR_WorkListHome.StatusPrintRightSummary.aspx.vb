@@ -340,15 +340,15 @@ Partial Public Class LR_WorkListHome
         Return serRslt
     End Function
 
-    Public Sub RightSummaryBasedModifiedCode(Optional ByVal totalItems As Integer = 0,
-                                             Optional ByVal emergencyCNT As Integer = 0,
-                                             Optional ByVal vipCNT As Integer = 0,
-                                             Optional ByVal vvipCNT As Integer = 0,
-                                             Optional ByVal opCNT As Integer = 0,
-                                             Optional ByVal ipCNT As Integer = 0,
-                                             Optional ByVal sampleCNT As Integer = 0,
-                                             Optional ByVal highpCNT As Integer = 0,
-                                             Optional ByVal screenName As String = "DisplayWorkList")
+    Public Sub FillRightSummary(Optional ByVal totalItems As Integer = 0,
+                                Optional ByVal emergencyCNT As Integer = 0,
+                                Optional ByVal vipCNT As Integer = 0,
+                                Optional ByVal vvipCNT As Integer = 0,
+                                Optional ByVal opCNT As Integer = 0,
+                                Optional ByVal ipCNT As Integer = 0,
+                                Optional ByVal sampleCNT As Integer = 0,
+                                Optional ByVal highpCNT As Integer = 0,
+                                Optional ByVal screenName As String = "DisplayWorkList")
 
 
         If (screenName = "DisplayWorkList") Then
@@ -469,7 +469,7 @@ Partial Public Class LR_WorkListHome
 
     End Function
 
-    Public Sub hideUnNcessaryInfo()
+    Public Sub hideUnnecessaryInfo()
         RunScript("$('span[id*=LBLworkGroups').parent().css({ 'display': 'none' });", False)
         RunScript("$('span[id*=LBLworkGroups').parent().next().css({ 'display': 'none' });", False)
 
@@ -495,10 +495,10 @@ Partial Public Class LR_WorkListHome
 
     Protected Sub btnSamplePendForAcceptence_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSamplePendForAcceptence.ServerClick
         hidType.Value = "PA"
-        PedAcceptence()
+        SamplePendForAcceptence()
         generateResultTable("", "", "", "", "", "")
     End Sub
-    Private Sub PedAcceptence()
+    Private Sub SamplePendForAcceptence()
 
         RunScript("$('#BtnWorkListStatus').removeClass('ActiveButton');", True)
         RunScript("$('#BtnSampPendAccept').removeClass('ActiveButton');", True)

@@ -64,7 +64,7 @@ Partial Class LR_WorkListHome
                 showThisMessageAsError("Date range cannot be blank!")
                 PLHlist.Controls.Clear()
                 RunScript("disableButtons();", False)
-                RightSummaryBasedModifiedCode(0, 0, 0, 0, 0, 0, 0, 0, "DisplayWorkList")
+                FillRightSummary(0, 0, 0, 0, 0, 0, 0, 0, "DisplayWorkList")
                 Exit Sub
             ElseIf hdnSTRWorkGroup.Value.Trim = "" Or hdnWorkGroup.Value.Trim = "" Then
 
@@ -72,7 +72,7 @@ Partial Class LR_WorkListHome
                 RunScript("$('#txtWorkGroup').focus();", True)
                 PLHlist.Controls.Clear()
                 RunScript("disableButtons();", False)
-                RightSummaryBasedModifiedCode(0, 0, 0, 0, 0, 0, 0, 0, "DisplayWorkList")
+                FillRightSummary(0, 0, 0, 0, 0, 0, 0, 0, "DisplayWorkList")
                 Exit Sub
             End If
 
@@ -444,9 +444,9 @@ Partial Class LR_WorkListHome
                 LBLselectedCNT.Visible = True
                 LBLstatus.Visible = False
                 If hdnClickingType.Value.Trim.ToLower.Contains("main") Then
-                    RightSummaryBasedModifiedCode(dtSearchResult.Rows.Count, strEmergency, vipcounter, vvipcounter, opPriority, ipPriority, samplecounter, hpcount, hdnScreenName.Value)
+                    FillRightSummary(dtSearchResult.Rows.Count, strEmergency, vipcounter, vvipcounter, opPriority, ipPriority, samplecounter, hpcount, hdnScreenName.Value)
                 Else
-                    RightSummaryBasedModifiedCode(CInt(Val(LBLtests.Text.Trim)), CInt(Val(LBLworkGroups.Text.Trim)), CInt(Val(LBLopS.Text.Trim)), CInt(Val(LBLresultPending.Text.Trim)), CInt(Val(LBLresultNotVerified.Text.Trim)), CInt(Val(LBLresultVerified.Text.Trim)), CInt(Val(LBLsamples.Text.Trim)), CInt(Val(LBLipS.Text.Trim)), hdnScreenName.Value.Trim)
+                    FillRightSummary(CInt(Val(LBLtests.Text.Trim)), CInt(Val(LBLworkGroups.Text.Trim)), CInt(Val(LBLopS.Text.Trim)), CInt(Val(LBLresultPending.Text.Trim)), CInt(Val(LBLresultNotVerified.Text.Trim)), CInt(Val(LBLresultVerified.Text.Trim)), CInt(Val(LBLsamples.Text.Trim)), CInt(Val(LBLipS.Text.Trim)), hdnScreenName.Value.Trim)
                 End If
                 RunScript("SetPagination();", True)
                 RunScript("$('.dataTables_scroll').css('display','block');", False)
@@ -459,7 +459,7 @@ Partial Class LR_WorkListHome
                 LBLselectedCNT.Visible = False
                 LBLstatus.Visible = False
                 hdnClickingType.Value = "main"
-                RightSummaryBasedModifiedCode(0, 0, 0, 0, 0, 0, 0, 0, "DisplayWorkList")
+                FillRightSummary(0, 0, 0, 0, 0, 0, 0, 0, "DisplayWorkList")
             End If
 
 
