@@ -21,17 +21,17 @@ Partial Class LR_WorkListHome
 
         If Not Page.IsPostBack Then
             Try
-                Dim SelectionType As String = Request.Url.ToString()
+                Dim strUrl As String = Request.Url.ToString()
                 Dim blnScreenSelection As Boolean = False
 
                 ' The URL check is case-insensitive, so any URL that contains frmleftmenu counts
                 ' as reached from the side menu.
-                If SelectionType.ToLower().Contains("frmleftmenu") Then
+                If strUrl.ToLower().Contains("frmleftmenu") Then
                     blnScreenSelection = True
                 End If
 
                 Dim objWR As New LabResultBLL()
-                Dim intDefineOld As Integer
+                Dim intBackDays As Integer
                 objGenFun.CheckSession()
 
                 If Len(hdnNSCode.Value) = 0 Then
@@ -41,12 +41,12 @@ Partial Class LR_WorkListHome
 
                 RunScript("$('input[id*=hdnCurrentActive]').val('work');", False)
                 RunScript("$('input[id*=hdnStatusDate]').val('');", False)
-                intDefineOld = objWR.GetLabBackdaysParameter(Session("HoCode"))
+                intBackDays = objWR.GetLabBackdaysParameter(Session("HoCode"))
                 ' The look-back setting is negated so DateAdd moves backwards. For example, 7
                 ' becomes -7, giving a from-date seven days before today.
-                intDefineOld = intDefineOld * -1
+                intBackDays = intBackDays * -1
 
-                hdnFrmDate.Value = objGenFun.GetDateString(DateAdd(DateInterval.Day, intDefineOld, Now.Date), "dd/MM/yyyy")
+                hdnFrmDate.Value = objGenFun.GetDateString(DateAdd(DateInterval.Day, intBackDays, Now.Date), "dd/MM/yyyy")
                 hdnToDate.Value = objGenFun.GetDateString(Now.Date, "dd/MM/yyyy")
                 hdnClickingType.Value = "main"
 
@@ -131,39 +131,33 @@ Partial Class LR_WorkListHome
     'Input: Optional flag, "N" stores the selected procedure groups in session
     'Output: Fills the selection panel with the user's procedure groups
     Public Sub FillProcedures(Optional ByVal CalFrm As Char = "N")
-        Dim dtCounter As DataTable = New DataTable()
-        Dim STRSec As String = ""
-        Dim Str As String = ""
-        Dim STRHidden As String = ""
+        Dim dtProcedureGroups As DataTable = New DataTable()
+        Dim strHTML As String = ""
         Dim strChecked As String = ""
         Dim strActive As String = ""
         Dim strNScodes As String = ""
-        Dim Strcount As Integer = 0
+        Dim intCount As Integer = 0
         Dim objLab As New LabResultBLL()
 
-        STRSec = ""
-        Str = ""
-        STRHidden = ""
-        Str = ""
-        STRSec = ""
+        strHTML = ""
         strActive = ""
         strChecked = ""
-        dtCounter.Clear()
-        Strcount = 0
+        dtProcedureGroups.Clear()
+        intCount = 0
         strNScodes = ""
 
-        dtCounter = objLab.GetProcedureGroups(Request("Module"), Session("UserCode"))
+        dtProcedureGroups = objLab.GetProcedureGroups(Request("Module"), Session("UserCode"))
         If Not IsNothing(Session("PgCode")) And Len(hdnNSCode.Value) = 0 Then
             ' The stored codes seed a blank selection only. Quote characters are stripped from
             ' them before the list is compared against them.
             hdnNSCode.Value = Session("PgCode").ToString.Replace("'", "")
         End If
-        If dtCounter.Rows.Count > 0 Then
-            Str = "<ul style='padding:0px;margin-top:0px;min-width:230px !important'><span style='line-height: 18px;margin-left:0px;width:100%;box-sizing:border-box;margin-top: 0px;' class='DocSelTitle'><input type='checkbox' id='ChkAll' runat='server' style='float: left;margin-right: 19px;left:6px;top:2px'/>Change Procedure Groups</span> <img id='imgNurseClose' src='../Img/whiteclose.png' title='Close' class='BoxClose' style='background: rgb(100, 93, 93);opacity: unset;width: 14px;background: rgb(211, 71, 27);top:6px; height: 14px;padding:3px;margin-right: 0px;margin-top:18px;'>"
-            Str += "<div style='width:100%;box-sizing:border-box;max-height:265px;margin-bottom:5px;overflow-y:auto'>"
+        If dtProcedureGroups.Rows.Count > 0 Then
+            strHTML = "<ul style='padding:0px;margin-top:0px;min-width:230px !important'><span style='line-height: 18px;margin-left:0px;width:100%;box-sizing:border-box;margin-top: 0px;' class='DocSelTitle'><input type='checkbox' id='ChkAll' runat='server' style='float: left;margin-right: 19px;left:6px;top:2px'/>Change Procedure Groups</span> <img id='imgNurseClose' src='../Img/whiteclose.png' title='Close' class='BoxClose' style='background: rgb(100, 93, 93);opacity: unset;width: 14px;background: rgb(211, 71, 27);top:6px; height: 14px;padding:3px;margin-right: 0px;margin-top:18px;'>"
+            strHTML += "<div style='width:100%;box-sizing:border-box;max-height:265px;margin-bottom:5px;overflow-y:auto'>"
             ' Groups are listed in description order. Checkbox ids are numbered 1..n in that same
             ' order, and data-Nscode carries each row's code.
-            For Each dr As DataRow In dtCounter.Select("", "PGC_DESC")
+            For Each dr As DataRow In dtProcedureGroups.Select("", "PGC_DESC")
                 If hdnNSCode.Value <> "" Then
                     ' A row counts as selected when its code is one of the comma-separated
                     ' codes held in hdnNSCode.
@@ -180,15 +174,15 @@ Partial Class LR_WorkListHome
                     strChecked = " checked='checked' "
                     strNScodes = strNScodes & dr("PG_CODE") & ","
                 End If
-                Strcount = Strcount + 1
-                Str = Str & "<li data-Nscode=" & dr("PG_CODE") & "><a style='width:100% !important;box-sizing:border-box;height:30px;' href='#' " & strActive & "><input type='checkbox' " & strChecked & " id=chkProcedure" & Strcount.ToString & " style='float: left;margin-right: 19px;top: 3px;'/>" & Trim(StrConv(Trim(dr("PGC_DESC")), VbStrConv.ProperCase)) & "</a></li>"
+                intCount = intCount + 1
+                strHTML = strHTML & "<li data-Nscode=" & dr("PG_CODE") & "><a style='width:100% !important;box-sizing:border-box;height:30px;' href='#' " & strActive & "><input type='checkbox' " & strChecked & " id=chkProcedure" & intCount.ToString & " style='float: left;margin-right: 19px;top: 3px;'/>" & Trim(StrConv(Trim(dr("PGC_DESC")), VbStrConv.ProperCase)) & "</a></li>"
             Next
-            Str += "</ul>"
-            Str += "<div style='width:100%;box-sizing:border-box;text-align:center;background-color: #f1f1f1;'>"
-            Str += "<input type='button' class='NewButton' id='btnNurseOk' value='OK' runat='server' style='width: 55px;margin-left: 0px !important;margin-top: 5px;margin-bottom: 5px;'/>"
-            Str += "<input type='button' class='NewButton' id='btnNurseClose' value='Cancel' runat='server' style='width: 55px;margin-left: 4px' />"
-            Str += "</div>"
-            divNurseStationSel.InnerHtml = Str
+            strHTML += "</ul>"
+            strHTML += "<div style='width:100%;box-sizing:border-box;text-align:center;background-color: #f1f1f1;'>"
+            strHTML += "<input type='button' class='NewButton' id='btnNurseOk' value='OK' runat='server' style='width: 55px;margin-left: 0px !important;margin-top: 5px;margin-bottom: 5px;'/>"
+            strHTML += "<input type='button' class='NewButton' id='btnNurseClose' value='Cancel' runat='server' style='width: 55px;margin-left: 4px' />"
+            strHTML += "</div>"
+            divNurseStationSel.InnerHtml = strHTML
         Else
             divNurseStationSel.InnerHtml = ""
             ' The hide call is deferred to document ready because the script block can run before

@@ -17,23 +17,21 @@ Partial Class LR_WorkListHome
         Dim objDB As New ClassDbFunctions
         Try
 
-            Dim sbJS As New StringBuilder
+            Dim sbHTML As New StringBuilder
             Dim jls As New LiteralControl
 
-            sbJS = New StringBuilder
-            jls = New LiteralControl
-            sbJS.Append("<html>")
-            sbJS.Append("<head>")
-            sbJS.Append("<link href='../CSS/bluestyle.css' rel='stylesheet'>")
-            sbJS.Append("<script type='text/javascript'>")
-            sbJS.Append("window.history.forward();")
-            sbJS.Append("</script>")
-            sbJS.Append("</head>")
-            sbJS.Append("<body style='background:white'>")
-            sbJS.Append("<div id='divPageLoad' style='display: block;  margin: -200px;'></div>")
-            sbJS.Append("</body>")
-            sbJS.Append("</html>")
-            jls.Text = sbJS.ToString
+            sbHTML.Append("<html>")
+            sbHTML.Append("<head>")
+            sbHTML.Append("<link href='../CSS/bluestyle.css' rel='stylesheet'>")
+            sbHTML.Append("<script type='text/javascript'>")
+            sbHTML.Append("window.history.forward();")
+            sbHTML.Append("</script>")
+            sbHTML.Append("</head>")
+            sbHTML.Append("<body style='background:white'>")
+            sbHTML.Append("<div id='divPageLoad' style='display: block;  margin: -200px;'></div>")
+            sbHTML.Append("</body>")
+            sbHTML.Append("</html>")
+            jls.Text = sbHTML.ToString
             PLHlist.Controls.Clear()
             PLHlist.Controls.Add(jls)
 
@@ -96,27 +94,24 @@ Partial Class LR_WorkListHome
             Dim priorityType As String = hdnPriorityType.Value.Trim
             Dim workgroupCode As String = hdnWorkGroup.Value.Trim
             Dim patientType As String = hdnPatientType.Value.Trim
-            Dim NursingStation As String = hdnNSCode.Value.Trim
+            Dim procedureGroups As String = hdnNSCode.Value.Trim
 
             Dim dtSearchResult As New DataTable
             Dim objMediLabRes As New Cylaza.Sysatro.CAS.Domain.LabResultBLL
-            Dim jls1 As New LiteralControl
-            Dim whereClause As String = ""
+            Dim subFilter As String = ""
             If hdnClickingType.Value.Trim().ToLower().Contains("subvip") Then
-                whereClause = "subvip"
+                subFilter = "subvip"
             ElseIf hdnClickingType.Value.Trim().ToLower().Contains("subvvip") Then
-                whereClause = "subvvip"
+                subFilter = "subvvip"
             ElseIf hdnClickingType.Value.Trim().ToLower().Contains("highp") Then
-                whereClause = "highp"
+                subFilter = "highp"
             End If
 
             dtSearchResult = objMediLabRes.GetInfoForWorkListPreparation(Session("HoCode"), Session("OutletCode"), dtFrom, dtTo, ipOpType, _
                                                                          priorityType, workgroupCode, _
-                                                                         patientType, NursingStation, whereClause)
+                                                                         patientType, procedureGroups, subFilter)
 
             Dim objDisplayTable As New Table
-
-            Dim lblRowCount As New Label
 
             objDisplayTable.Attributes.Add("border", "0")
             objDisplayTable.Attributes.Add("Width", "100%")
@@ -182,15 +177,14 @@ Partial Class LR_WorkListHome
 
             objDisplayTable.Controls.Add(objHeaderRow)
             If dtSearchResult.Rows.Count > 0 Then
-                Dim sbErrorProcessMsg As New StringBuilder
                 Dim count As Integer = 0
-                Dim workNumHolder As String = ""
-                Dim strEmergency As Integer = 0
+                Dim prevSampleNo As String = ""
+                Dim emergencyCounter As Integer = 0
                 Dim vipcounter As Integer = 0
                 Dim vvipcounter As Integer = 0
                 Dim hpcount As Integer = 0
-                Dim opPriority As Integer = 0
-                Dim ipPriority As Integer = 0
+                Dim opCounter As Integer = 0
+                Dim ipCounter As Integer = 0
                 Dim samplecounter As Integer = 0
                 For Each dr As DataRow In dtSearchResult.Rows
                     count += 1
@@ -210,7 +204,7 @@ Partial Class LR_WorkListHome
                     objCELL.Controls.Add(jsHDN)
                     objRow.Cells.Add(objCELL)
 
-                    Dim stringpass As String = ""
+                    Dim strPriorityFlag As String = ""
                     Dim strTypeFlag As String = ""
                     objCELL = New TableCell
                     objCELL.Attributes.Add("class", "WorkNumCol")
@@ -232,9 +226,9 @@ Partial Class LR_WorkListHome
                     objCELL.Attributes.Add("class", "SampleNumCol")
                     If Not IsDBNull(dr("smc_slno")) Then
                         objCELL.Text = dr("smc_slno").ToString
-                        If workNumHolder <> dr("smc_slno").ToString Then
+                        If prevSampleNo <> dr("smc_slno").ToString Then
                             samplecounter += 1
-                            workNumHolder = dr("smc_slno").ToString
+                            prevSampleNo = dr("smc_slno").ToString
                         End If
 
                     Else
@@ -300,7 +294,6 @@ Partial Class LR_WorkListHome
                         End If
 
                     Else
-                        sbErrorProcessMsg.AppendLine("<td></td>")
                         objCELL.Text = ("")
                     End If
                     objRow.Cells.Add(objCELL)
@@ -323,11 +316,11 @@ Partial Class LR_WorkListHome
                         If (dr("BMC_IPOP").ToString.Trim.ToUpper = "I") Then
                             objCELL.Text = dr("ip_no").ToString
                             strTypeFlag = "<div title='In Patient' style='width:18px;' class='IP Legend '>IP</div>"
-                            ipPriority += 1
+                            ipCounter += 1
                         Else
                             objCELL.Text = ""
                             strTypeFlag = "<div title='Out Patient' class='OP Legend '>OP</div>"
-                            opPriority += 1
+                            opCounter += 1
                         End If
                     End If
                     objRow.Cells.Add(objCELL)
@@ -338,22 +331,22 @@ Partial Class LR_WorkListHome
 
                         Select Case dr("TTC_PTTYPE").ToString.Replace(" ", "").Trim.ToUpper
                             Case "VIP"
-                                stringpass = "<img src='../Img/vip.png' style='margin-left:2px;' alt='VIP' title='VIP' />"
+                                strPriorityFlag = "<img src='../Img/vip.png' style='margin-left:2px;' alt='VIP' title='VIP' />"
                                 vipcounter += 1
                             Case "VVIP"
-                                stringpass = "<img src='../Img/vvip.png' style='margin-left:2px;' alt='VVIP' title='VVIP' />"
+                                strPriorityFlag = "<img src='../Img/vvip.png' style='margin-left:2px;' alt='VVIP' title='VVIP' />"
                                 vvipcounter += 1
                             Case Else
                                 If Not IsDBNull(dr("seq")) Then
                                     If dr("seq").ToString.Trim = "0" Then 'HIGH PRIORITY REQUEST CONDITION
-                                        stringpass &= "<div id='DivEmrgency' class='Priority Legend ' title='High Priority Request' style='cursor: pointer; '><b>HP</b></div>"
+                                        strPriorityFlag &= "<div id='DivEmrgency' class='Priority Legend ' title='High Priority Request' style='cursor: pointer; '><b>HP</b></div>"
                                         hpcount += 1
                                     End If
                                 End If
                                 If Not IsDBNull(dr("emergency")) Then 'EMERGENCY CONDITION
                                     If dr("emergency").ToString.Trim = "Y" Then
-                                        strEmergency += 1
-                                        stringpass &= "<img src='../Img/Emergency.png' title='Priority Type Emergency' style='float: left;margin-left:0px;' />"
+                                        emergencyCounter += 1
+                                        strPriorityFlag &= "<img src='../Img/Emergency.png' title='Priority Type Emergency' style='float: left;margin-left:0px;' />"
                                     End If
                                 End If
                         End Select
@@ -376,7 +369,7 @@ Partial Class LR_WorkListHome
                         objCELL.Controls.Add(lblHDN)
                     End If
 
-                    objCELL.Controls.Add(New LiteralControl(strTypeFlag & stringpass))
+                    objCELL.Controls.Add(New LiteralControl(strTypeFlag & strPriorityFlag))
 
                     lblHDN = New HtmlInputHidden
                     If Not IsDBNull(dr("pd_code")) Then
@@ -435,16 +428,16 @@ Partial Class LR_WorkListHome
                 showThisMessageAsError(, False)
                 LBLselectedCNT.Text = "Selected Count : 0"
                 LBLstatus.Text = "Total : " & dtSearchResult.Rows.Count.ToString
-                LBLstatus.Text &= " | Emergency : " & strEmergency.ToString
+                LBLstatus.Text &= " | Emergency : " & emergencyCounter.ToString
                 LBLstatus.Text &= " | VIP : " & vipcounter.ToString
                 LBLstatus.Text &= " | VVIP : " & vvipcounter.ToString
-                LBLstatus.Text &= " | OP : " & opPriority.ToString
-                LBLstatus.Text &= " | IP : " & ipPriority.ToString
+                LBLstatus.Text &= " | OP : " & opCounter.ToString
+                LBLstatus.Text &= " | IP : " & ipCounter.ToString
 
                 LBLselectedCNT.Visible = True
                 LBLstatus.Visible = False
                 If hdnClickingType.Value.Trim.ToLower.Contains("main") Then
-                    FillRightSummary(dtSearchResult.Rows.Count, strEmergency, vipcounter, vvipcounter, opPriority, ipPriority, samplecounter, hpcount, hdnScreenName.Value)
+                    FillRightSummary(dtSearchResult.Rows.Count, emergencyCounter, vipcounter, vvipcounter, opCounter, ipCounter, samplecounter, hpcount, hdnScreenName.Value)
                 Else
                     FillRightSummary(CInt(Val(LBLtests.Text.Trim)), CInt(Val(LBLworkGroups.Text.Trim)), CInt(Val(LBLopS.Text.Trim)), CInt(Val(LBLresultPending.Text.Trim)), CInt(Val(LBLresultNotVerified.Text.Trim)), CInt(Val(LBLresultVerified.Text.Trim)), CInt(Val(LBLsamples.Text.Trim)), CInt(Val(LBLipS.Text.Trim)), hdnScreenName.Value.Trim)
                 End If
@@ -478,15 +471,14 @@ Partial Class LR_WorkListHome
     Public Sub showThisMessageAsError(Optional ByVal errorMsg As String = "Error ....", Optional ByVal showFlag As Boolean = True)
         Try
 
-            Dim strFrmDate, strToDate, strIPOP, strPriority, strNSCode, strTestCode, strLabCode, strWorkGroup, strPatientType As String
+            Dim strFrmDate, strToDate, strIPOP, strPriority, strNSCode, strSTRWorkGroup, strWorkGroup, strPatientType As String
             Dim strChkBoxList, strSTRPatientType As String
             strFrmDate = ""
             strToDate = ""
             strIPOP = ""
             strPriority = ""
             strNSCode = ""
-            strTestCode = ""
-            strLabCode = ""
+            strSTRWorkGroup = ""
             strWorkGroup = ""
             strPatientType = ""
             strSTRPatientType = ""
@@ -504,16 +496,12 @@ Partial Class LR_WorkListHome
                 strNSCode = hdnNSCode.Value.Trim
             End If
 
-            If Len(hdnTestCode.Value.Trim) > 0 Then
-                strTestCode = hdnTestCode.Value.Trim
-            End If
-
             If Len(hdnWorkGroup.Value.Trim) > 0 Then
                 strWorkGroup = hdnWorkGroup.Value.Trim
             End If
 
             If Len(hdnSTRWorkGroup.Value.Trim) > 0 Then
-                strLabCode = hdnSTRWorkGroup.Value.Trim
+                strSTRWorkGroup = hdnSTRWorkGroup.Value.Trim
             End If
 
             If Len(hdnPatientType.Value.Trim) > 0 Then
@@ -557,8 +545,8 @@ Partial Class LR_WorkListHome
             If Len(strWorkGroup) > 0 Then
                 hdnWorkGroup.Value = strWorkGroup
             End If
-            If Len(strLabCode) > 0 Then
-                hdnSTRWorkGroup.Value = strLabCode
+            If Len(strSTRWorkGroup) > 0 Then
+                hdnSTRWorkGroup.Value = strSTRWorkGroup
             End If
             If Len(strPatientType) > 0 Then
                 hdnPatientType.Value = strPatientType
@@ -578,7 +566,7 @@ Partial Class LR_WorkListHome
                 hdnCHKselections.Value = strChkBoxList
             End If
 
-            RunScript("overwriteDivSampleColSelection('" & HttpUtility.JavaScriptStringEncode(strFrmDate) & "', '" & HttpUtility.JavaScriptStringEncode(strToDate) & "', '" & HttpUtility.JavaScriptStringEncode(strLabCode) & "', '" & HttpUtility.JavaScriptStringEncode(strSTRPatientType) & "');", False)
+            RunScript("overwriteDivSampleColSelection('" & HttpUtility.JavaScriptStringEncode(strFrmDate) & "', '" & HttpUtility.JavaScriptStringEncode(strToDate) & "', '" & HttpUtility.JavaScriptStringEncode(strSTRWorkGroup) & "', '" & HttpUtility.JavaScriptStringEncode(strSTRPatientType) & "');", False)
             RunScript("setbackAlreadySelectedCHKs();", False)
         Catch ex As Exception
             objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
