@@ -41,7 +41,7 @@ Partial Public Class LR_WorkListHome
                 showThisMessageAsError("Work Group cannot be blank!", True)
                 RunScript("$('#txtWorkGroup').focus();", True)
                 hideUnnecessaryInfo()
-                LBLtests.Text = CStr(0)
+                LBLtests.Text = "0"
                 RunScript("$('span[id*=LBLtests').parent().closest('div').next().text('Batch(es) to Print');", False)
                 Exit Sub
             End If
@@ -87,7 +87,6 @@ Partial Public Class LR_WorkListHome
         Dim objGenFun As New GenFunction
         Dim strHocode As String
         Dim strOutletCode As String
-        Dim strResult As String
         Dim intsize As Integer
         Dim intFromWorkNum As Integer = 0
         Dim intToWorkNum As Integer = 0
@@ -99,9 +98,9 @@ Partial Public Class LR_WorkListHome
             strHocode = HttpContext.Current.Session("HoCode")
             strOutletCode = HttpContext.Current.Session("OutletCode")
             If intsize > 0 Then
-                Dim ObjDbFun As New LabResultBLL
+                Dim objLabResultBLL As New LabResultBLL
                 'Considering the related serial no 
-                strSLNo = ObjDbFun.GetLastWorkListSerial(strHocode, Now.Year, "WLG")
+                strSLNo = objLabResultBLL.GetLastWorkListSerial(strHocode, Now.Year, "WLG")
                 If Len(strSLNo) = 0 Then
                     Return "F"
                 End If
@@ -137,7 +136,7 @@ Partial Public Class LR_WorkListHome
                 If (intToWorkNum = 0) And (intFromWorkNum <> 0) Then
                     intToWorkNum = intFromWorkNum
                 End If
-                boolIsSuccess = ObjDbFun.UpdateWorkNumbers(WorkListNumDto, intFromWorkNum, intToWorkNum, strOutletCode, strHocode)
+                boolIsSuccess = objLabResultBLL.UpdateWorkNumbers(WorkListNumDto, intFromWorkNum, intToWorkNum, strOutletCode, strHocode)
                 If (boolIsSuccess) Then
                     Return "T"
                 Else
@@ -155,12 +154,12 @@ Partial Public Class LR_WorkListHome
     End Function
 
     Public Sub CreatePrintableBatches()
-        Dim ObjDbFun As LabResultBLL
+        Dim objLabResultBLL As LabResultBLL
         Dim PrintBatchesDt As DataTable
         Dim FromDatestr As String, ToDatestr As String
         Dim FromDate As Date, ToDate As Date
         Dim ObjDbfunctions As ClassDbFunctions
-        Dim LitMessage As LiteralControl, PrintSelCell As TableCell
+        Dim PrintSelCell As TableCell
         Dim mySearchTxt As String
         Try
             ObjDbfunctions = New ClassDbFunctions()
@@ -188,8 +187,7 @@ Partial Public Class LR_WorkListHome
             showThisMessageAsError("Error ....", False)
             'SET FROM DATE END
             PrintBatchesDt = New DataTable()
-            ObjDbFun = New LabResultBLL()
-            LitMessage = New LiteralControl()
+            objLabResultBLL = New LabResultBLL()
             mySearchTxt = ""
             If txtworkNoFrom.Value.Trim() <> "" Then
                 mySearchTxt = mySearchTxt & " AND WG.WLC_WORKLISTNOFROM >= '" & txtworkNoFrom.Value.Trim().Replace("'", "''") & "'"
@@ -201,7 +199,7 @@ Partial Public Class LR_WorkListHome
                 mySearchTxt = mySearchTxt & " AND T.TSC_PDCODESUB = '" & txtprocedureid.Value.Trim().Replace("'", "''") & "'"
             End If
 
-            PrintBatchesDt = ObjDbFun.GetBatchesForPrintSelection(Session("HoCode"), FromDate, ToDate, hdnWorkGroup.Value.Trim(), hdnTestCode.Value.Trim(), mySearchTxt)
+            PrintBatchesDt = objLabResultBLL.GetBatchesForPrintSelection(Session("HoCode"), FromDate, ToDate, hdnWorkGroup.Value.Trim(), hdnTestCode.Value.Trim(), mySearchTxt)
 
             If PrintBatchesDt.Rows.Count > 0 Then
                 Dim intLoop As Integer = 0
@@ -256,25 +254,25 @@ Partial Public Class LR_WorkListHome
                     intLoop = intLoop + 1
                     Dim PrintBatchRow As New TableRow()
                     PrintBatchRow.TableSection = TableRowSection.TableBody
-                    Dim PrintCHKCntrlCell As New HtmlControls.HtmlInputCheckBox
+                    Dim PrintCHKCntrl As New HtmlControls.HtmlInputCheckBox
                     If Not IsDBNull(datarow("WLD_DATE")) Then
-                        PrintCHKCntrlCell.Attributes.Add("title", datarow("WLD_DATE"))
+                        PrintCHKCntrl.Attributes.Add("title", datarow("WLD_DATE"))
                     End If
-                    PrintCHKCntrlCell.ID = "chkPrintBatchRow" & intLoop.ToString()
-                    PrintCHKCntrlCell.ClientIDMode = UI.ClientIDMode.Static
+                    PrintCHKCntrl.ID = "chkPrintBatchRow" & intLoop.ToString()
+                    PrintCHKCntrl.ClientIDMode = UI.ClientIDMode.Static
                     PrintSelCell = New TableCell()
                     PrintSelCell.ID = "CHKprintSelCell" & intLoop.ToString()
-                    PrintSelCell.Controls.Add(PrintCHKCntrlCell)
+                    PrintSelCell.Controls.Add(PrintCHKCntrl)
 
-                    Dim SerialHDNCntrlCell As New HtmlControls.HtmlInputHidden
-                    SerialHDNCntrlCell.ID = "hdnSerialForPrint" & intLoop.ToString()
-                    SerialHDNCntrlCell.Attributes.Add("runat", "server")
+                    Dim SerialHDNCntrl As New HtmlControls.HtmlInputHidden
+                    SerialHDNCntrl.ID = "hdnSerialForPrint" & intLoop.ToString()
+                    SerialHDNCntrl.Attributes.Add("runat", "server")
                     If Not IsDBNull(datarow("WLC_SLNO")) Then
-                        SerialHDNCntrlCell.Value = datarow("WLC_SLNO").ToString()
+                        SerialHDNCntrl.Value = datarow("WLC_SLNO").ToString()
                     Else
-                        SerialHDNCntrlCell.Value = ""
+                        SerialHDNCntrl.Value = ""
                     End If
-                    PrintSelCell.Controls.Add(SerialHDNCntrlCell)
+                    PrintSelCell.Controls.Add(SerialHDNCntrl)
                     PrintBatchRow.Cells.Add(PrintSelCell)
                     PrintSelCell = New TableCell()
                     PrintSelCell.Text = intLoop.ToString()

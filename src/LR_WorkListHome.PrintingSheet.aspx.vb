@@ -28,33 +28,29 @@ Partial Class LR_WorkListHome
     Public Sub CreatePrintingSheet()
 
         Dim BLLobj As LabResultBLL
-        Dim dtPrint As New DataTable
         Dim dtWorkListDetl As New DataTable
         Dim strBlankHTML As String = ""
         Dim WorkListSampleHTML As New StringBuilder
         Dim ImageHTML As New StringBuilder
         Dim objGenFun As New GenFunction
         BLLobj = New LabResultBLL
-        Dim readerSampleLoggin As StreamReader
-        Dim writertext As String = ""
-        WorkListSampleHTML.Append("")
+        Dim readerWorkList As StreamReader
 
         Try
-            Dim references As String = Server.MapPath("~") & "\html\"
-            Dim filename As New FileInfo(references & "LabResultWorkList.htm")
-            readerSampleLoggin = filename.OpenText()
-            strBlankHTML = Server.HtmlDecode(readerSampleLoggin.ReadToEnd())
-            readerSampleLoggin.Close()
+            Dim strHtmlFolder As String = Server.MapPath("~") & "\html\"
+            Dim filename As New FileInfo(strHtmlFolder & "LabResultWorkList.htm")
+            readerWorkList = filename.OpenText()
+            strBlankHTML = Server.HtmlDecode(readerWorkList.ReadToEnd())
+            readerWorkList.Close()
             objGenFun.HospitalInformation(strBlankHTML, "")
 
             Dim frmdate As Date = Nothing
             Dim toDate As Date = Nothing
-            Dim Frminfo As System.IFormatProvider = CultureInfo.CreateSpecificCulture("en-GB").DateTimeFormat
             If (objGenFun.ConvertToDate(hdnFrmDate.Value.Trim, frmdate, "dd/MM/yyyy") = False) Then
                 Throw New Exception("Invalid From Date!")
             ElseIf (objGenFun.ConvertToDate(hdnToDate.Value.Trim, toDate, "dd/MM/yyyy") = False) Then
                 Throw New Exception("Invalid To Date!")
-            ElseIf (Len(hdnSelectedPrintingNums.Value.Trim) <= 0) Then ' Step4 : Perform Validation
+            ElseIf (Len(hdnSelectedPrintingNums.Value.Trim) <= 0) Then
                 RunScript("ShowError('Info','Printing batches not found');", False)
                 Exit Sub
             End If
@@ -66,10 +62,10 @@ Partial Class LR_WorkListHome
             strBlankHTML = strBlankHTML.Replace("[ValOfAddtnlCol]", "From " + Server.HtmlEncode(hdnFrmDate.Value.Trim) + " To " + Server.HtmlEncode(hdnToDate.Value.Trim))
             strBlankHTML = strBlankHTML.Replace("[WorkGroup]", Server.HtmlEncode(hdnSTRWorkGroup.Value))
 
-            Dim prevWorkNo As String = ""
+            Dim prevSampleNo As String = ""
             Dim sampleSlNo As Integer = 0
             dtWorkListDetl.Clear()
-            dtWorkListDetl = BLLobj.GetWorkListPrintingMatter(CStr(Session("HoCode")), CStr(Session("OutletCode")), hdnSelectedPrintingNums.Value.Trim, hdnTestCode.Value.Trim)
+            dtWorkListDetl = BLLobj.GetWorkListPrintingMatter(Session("HoCode"), Session("OutletCode"), hdnSelectedPrintingNums.Value.Trim, hdnTestCode.Value.Trim)
             WorkListSampleHTML.AppendLine("<div style='overflow-y: auto;'><table cellspacing='0'  class='TableData' style='width:100%;'>")
             If (dtWorkListDetl.Rows.Count > 0) Then
                 WorkListSampleHTML.AppendLine("<tr>")
@@ -88,7 +84,7 @@ Partial Class LR_WorkListHome
                 For rowIndex As Integer = 0 To dtWorkListDetl.Rows.Count - 1
 
                     WorkListSampleHTML.AppendLine("<tr>")
-                    If prevWorkNo.ToLower <> dtWorkListDetl.Rows(rowIndex)("smc_slno").ToString.Trim.ToLower Then
+                    If prevSampleNo.ToLower <> dtWorkListDetl.Rows(rowIndex)("smc_slno").ToString.Trim.ToLower Then
                         sampleSlNo += 1
                         WorkListSampleHTML.AppendLine("<td style='border-top:1px solid silver'>" & CStr(sampleSlNo) & "</td>")
                         If IsDBNull(dtWorkListDetl.Rows(rowIndex)("tsc_worklistno")) = False Then
@@ -98,7 +94,7 @@ Partial Class LR_WorkListHome
                         End If
                         If IsDBNull(dtWorkListDetl.Rows(rowIndex)("smc_slno")) = False Then
                             WorkListSampleHTML.AppendLine("<td style='border-top:1px solid silver'>" & dtWorkListDetl.Rows(rowIndex)("smc_slno") & "</td>")
-                            prevWorkNo = dtWorkListDetl.Rows(rowIndex)("smc_slno").ToString.Trim
+                            prevSampleNo = dtWorkListDetl.Rows(rowIndex)("smc_slno").ToString.Trim
                         Else
                             WorkListSampleHTML.AppendLine("<td style='border-top:1px solid silver'></td>")
                         End If
@@ -218,16 +214,16 @@ Partial Class LR_WorkListHome
             ImageHTML.AppendLine("<img id='imgbtnclose' alt='Close' title='Close' src='../img/Icon_Close.jpg' style='border: none;cursor:pointer;' onclick='printSearch();' />")
             ImageHTML.AppendLine("</div>")
 
-            Dim literalFirstSampleLoggin As New LiteralControl()
-            Dim literal22 As New LiteralControl()
-            literalFirstSampleLoggin.Text = strBlankHTML
-            literal22.Text = ImageHTML.ToString
+            Dim literalWorkList As New LiteralControl()
+            Dim literalTools As New LiteralControl()
+            literalWorkList.Text = strBlankHTML
+            literalTools.Text = ImageHTML.ToString
             WorkListSampleHTML.Clear()
             ImageHTML.Clear()
 
             PLHlist.Controls.Clear()
-            PLHlist.Controls.Add(literal22)
-            PLHlist.Controls.Add(literalFirstSampleLoggin)
+            PLHlist.Controls.Add(literalTools)
+            PLHlist.Controls.Add(literalWorkList)
         Catch ex As Exception
             objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & _
                                      " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")

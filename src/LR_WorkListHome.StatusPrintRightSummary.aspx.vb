@@ -17,12 +17,9 @@ Partial Public Class LR_WorkListHome
 
         Dim ObjResultBLL As LabResultBLL
         Dim dt As DataTable = New DataTable
-        Dim dtRes As DataTable = New DataTable
-        Dim hospname As String
-        hospname = ""
 
-        Dim sbHead As StringBuilder
-        sbHead = New StringBuilder
+        Dim sbTools As StringBuilder
+        sbTools = New StringBuilder
 
         Dim sbHtml As StringBuilder
         sbHtml = New StringBuilder
@@ -32,7 +29,6 @@ Partial Public Class LR_WorkListHome
         Dim strFileContent As String
         strFileContent = ""
         ObjResultBLL = New LabResultBLL
-        sbHead.Append("")
 
 
         Try
@@ -51,8 +47,6 @@ Partial Public Class LR_WorkListHome
 
             startTestDate = Nothing
             EndTestDate = Nothing
-
-            Dim nfi As IFormatProvider = System.Globalization.CultureInfo.CreateSpecificCulture("en-GB").DateTimeFormat
 
             ''''''======================================================================================================
             '''' get start date and time
@@ -174,24 +168,24 @@ Partial Public Class LR_WorkListHome
             sbHtml.AppendLine(" </table></div>")
             strFileContent = strFileContent.Replace("[Details]", sbHtml.ToString)
 
-            sbHead.AppendLine("<div id='divTools' class='tblReportTools' style='vertical-align: middle;margin-right:10px;'>")
-            sbHead.AppendLine("<a href='javascript:printdiv();'>")
+            sbTools.AppendLine("<div id='divTools' class='tblReportTools' style='vertical-align: middle;margin-right:10px;'>")
+            sbTools.AppendLine("<a href='javascript:printdiv();'>")
 
-            sbHead.AppendLine("<img src='../Img/Icon_Print.jpg' alt='Print' title='Print Report' style='border: none;' id='imgPrint' /></a>")
+            sbTools.AppendLine("<img src='../Img/Icon_Print.jpg' alt='Print' title='Print Report' style='border: none;' id='imgPrint' /></a>")
 
-            sbHead.AppendLine("<img id='imgbtnclose' alt='Close' title='Close' src='../img/Icon_Close.jpg' style='border: none;cursor:pointer;' onclick='CheckAndRunSearch();' />")
+            sbTools.AppendLine("<img id='imgbtnclose' alt='Close' title='Close' src='../img/Icon_Close.jpg' style='border: none;cursor:pointer;' onclick='CheckAndRunSearch();' />")
 
-            sbHead.AppendLine("</div>")
+            sbTools.AppendLine("</div>")
 
-            Dim header As LiteralControl = New LiteralControl()
-            Dim ltr As LiteralControl = New LiteralControl()
-            header.Text = strFileContent
-            ltr.Text = sbHead.ToString
+            Dim literalStatusList As LiteralControl = New LiteralControl()
+            Dim literalTools As LiteralControl = New LiteralControl()
+            literalStatusList.Text = strFileContent
+            literalTools.Text = sbTools.ToString
             sbHtml.Clear()
-            sbHead.Clear()
+            sbTools.Clear()
             PLHlist.Controls.Clear()
-            PLHlist.Controls.Add(ltr)
-            PLHlist.Controls.Add(header)
+            PLHlist.Controls.Add(literalTools)
+            PLHlist.Controls.Add(literalStatusList)
         Catch ex As Exception
             objGenFun.AddToLogFile("Method : " & Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message & " Exception Path : " & Current.Request.RawUrl, ex, "", "")
         End Try
@@ -202,32 +196,25 @@ Partial Public Class LR_WorkListHome
     <System.Web.Services.WebMethod()>
     Public Shared Function GetRightDivDetailTable(ByVal BaseStr As String, ByVal BaseValues As String, ByVal BaseDate As String) As WorkGroupTableCols()
         Dim ObjGenFunc As New GenFunction
-        Dim i As Integer
 
         Dim ObjList As New List(Of WorkGroupTableCols)
         Dim ObjInfo As New WorkGroupTableCols
-        Dim RsltArray As New ArrayList
-        Dim TmpArray() As String
-        TmpArray = Nothing
-        Dim Cnt As Integer = 0
 
 
         Try
 
             Dim dt As DataTable
-            Dim dtRes As DataTable
 
             dt = New DataTable
-            dtRes = New DataTable
 
-            Dim TmpDate As Date
-            TmpDate = Nothing
+            Dim dtBaseDate As Date
+            dtBaseDate = Nothing
 
-            If (Not ObjGenFunc.ConvertToDate(BaseDate.Trim, TmpDate, "dd/MM/yyyy")) Then
+            If (Not ObjGenFunc.ConvertToDate(BaseDate.Trim, dtBaseDate, "dd/MM/yyyy")) Then
                 Throw New Exception("Invalid Base Date!")
             End If
 
-            dt = New LabResultBLL().GetRightDivDetailTable(HttpContext.Current.Session("HoCode"), HttpContext.Current.Session("OutletCode"), TmpDate, BaseStr.Trim)
+            dt = New LabResultBLL().GetRightDivDetailTable(HttpContext.Current.Session("HoCode"), HttpContext.Current.Session("OutletCode"), dtBaseDate, BaseStr.Trim)
 
             If (dt.Rows.Count > 0) Then
 
@@ -334,10 +321,7 @@ Partial Public Class LR_WorkListHome
 
         rows.Add(dt.TableName, resultRows)
 
-        Dim serRslt As String
-        serRslt = serializer.Serialize(rows)
-
-        Return serRslt
+        Return serializer.Serialize(rows)
     End Function
 
     Public Sub FillRightSummary(Optional ByVal totalItems As Integer = 0,
@@ -458,14 +442,12 @@ Partial Public Class LR_WorkListHome
         End If
 
         Dim arrRes As String()
-        Dim retRes As Array
 
         ReDim arrRes(1)
         arrRes(0) = strPrefix
         arrRes(1) = CStr(iLastNo)
 
-        retRes = arrRes
-        Return retRes
+        Return arrRes
 
     End Function
 
