@@ -12,15 +12,9 @@ Partial Class LR_WorkListHome
 
     <WebMethod()> _
     Public Shared Function LoadAjax(ByVal paramData As Dictionary(Of String, String)) As String
-        Dim oPAssessmentBLL As New PAssessmentBLL
         Dim oLabResultBLL As New LabResultBLL
-        Dim oInvestigationBLL As New InvestigationBLL
-        Dim oInsuranceBLL As New InsuranceBLL
         Dim dt As New Data.DataTable
         Dim sb As New StringBuilder
-        Dim dtResult As New DataTable
-        Dim oDoctorBLL As New DoctorBLL
-        sb.Append("")
 
         Dim sFilter As String = ""
         Try

@@ -11,7 +11,7 @@ Imports System.Web.Services.Protocols
 Imports System.IO
 
 Partial Public Class LR_WorkListHome
-    Inherits System.Web.UI.Page 'System.Web.UI.Page
+    Inherits System.Web.UI.Page
 
     ''' <summary>
     ''' Rebuilds the legend bar from whatever the count labels hold when it runs. Val turns blank or
@@ -66,17 +66,17 @@ Partial Public Class LR_WorkListHome
                 Dim sColor As String
                 ' RGB puts red in the low byte, which is the order FromWin32 expects. ToHtml then
                 ' gives a #RRGGBB string for the inline background-color.
-                sColor = System.Drawing.ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(209, 0, 139))).ToString() 'pink for result pending'D1008B
+                sColor = System.Drawing.ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(209, 0, 139))) 'pink for result pending'D1008B
                 stringbuilderlegend.AppendLine("<td>")
                 stringbuilderlegend.AppendLine("<div><span style='padding: 6px;vertical-align: -webkit-baseline-middle;float: left;margin-right: -15px;margin-left: 15px;'>Result Pending</span><div title='Result Pending' onclick=""javascript:$('span[id*=LBLresultPending').parent().parent().click();"" style='Cursor:pointer;background-color:" & sColor & ";margin-left:10px;' class='Reserved Legend LGShadow ResultPending'>RP</div><span title='Result Pending' onclick=""javascript:$('span[id*=LBLresultPending').parent().parent().click();"" style='Cursor:pointer;'  class='Datacount'>" & Val(LBLresultPending.Text.Trim()) & "</span></div>")
                 stringbuilderlegend.AppendLine("</td>")
 
-                sColor = System.Drawing.ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(5, 148, 204))).ToString() 'blue for verification pending'0594CC
+                sColor = System.Drawing.ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(5, 148, 204))) 'blue for verification pending'0594CC
                 stringbuilderlegend.AppendLine("<td>")
                 stringbuilderlegend.AppendLine("<div><span style='padding: 6px;vertical-align: -webkit-baseline-middle;float: left;margin-right: -15px;margin-left: 15px;'>Verification Pending</span><div title='Verification Pending' onclick=""javascript:$('span[id*=LBLresultNotVerified').parent().parent().click();"" style='Cursor:pointer;background-color:" & sColor & ";margin-left:10px;' class='Reserved Legend LGShadow'>VP</div><span title='Verification Pending' onclick=""javascript:$('span[id*=LBLresultNotVerified').parent().parent().click();"" style='Cursor:pointer;'  class='Datacount'>" & Val(LBLresultNotVerified.Text.Trim()) & "</span></div>")
                 stringbuilderlegend.AppendLine("</td>")
 
-                sColor = System.Drawing.ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(255, 255, 255))).ToString() 'white for verified
+                sColor = System.Drawing.ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(255, 255, 255))) 'white for verified
                 stringbuilderlegend.AppendLine("<td>")
                 stringbuilderlegend.AppendLine("<div><span style='padding: 6px;vertical-align: -webkit-baseline-middle;float: left;margin-right: -15px;margin-left: 15px;'>Verified</span><div  title='Verified' onclick=""javascript:$('span[id*=LBLresultVerified').parent().parent().click();"" style='Cursor:pointer;background-color:" & sColor & ";margin-left:10px;' class='Reserved Legend LGShadow'>VD</div><span  title='Verified' onclick=""javascript:$('span[id*=LBLresultVerified').parent().parent().click();"" style='Cursor:pointer;'  class='Datacount'>" & Val(LBLresultVerified.Text.Trim()) & "</span></div>")
                 stringbuilderlegend.AppendLine("</td>")
@@ -84,11 +84,11 @@ Partial Public Class LR_WorkListHome
             End If
             stringbuilderlegend.AppendLine("</tr>")
             stringbuilderlegend.AppendLine("</table>")
-            Dim LBLlegend As New LiteralControl(stringbuilderlegend.ToString())
+            Dim litLegend As New LiteralControl(stringbuilderlegend.ToString())
             ' Clearing before adding makes a repeated call replace the legend instead of appending
             ' a second table.
             PLHlegend.Controls.Clear()
-            PLHlegend.Controls.Add(LBLlegend)
+            PLHlegend.Controls.Add(litLegend)
         Catch ex As Exception
             ' Errors are logged and not rethrown. The page still renders, and the placeholder
             ' keeps whatever it held before the failed call.

@@ -73,7 +73,7 @@ Partial Class LR_WorkListHome
             showThisMessageAsError("Error ....", False)
 
             Dim ResultTable As New System.Data.DataTable
-            Dim patbll As New LabResultBLL
+            Dim objLabResultBLL As New LabResultBLL
             Dim patientNumber As String = ""
 
 
@@ -83,7 +83,7 @@ Partial Class LR_WorkListHome
             End If
 
             If hidType.Value.Trim() = "WS" Then  'MAIN WORK LIST
-                ResultTable = patbll.GetLabResultStatusList(Session("HoCode"), Session("OutletCode"), dtfromDate, dtToDate, hdnWorkGroup.Value.Trim(), hdnIPOPtype.Value.Trim(), hdnResultType.Value.Trim(), hdnStatusDate.Value.Trim(), hdnNSCode.Value.Trim(), hdnPatientType.Value.Trim(), srchWorklistNo, srchSampleNo, srchpatientName, srchTest, srchBillNo, srchIPNo, patientNumber)
+                ResultTable = objLabResultBLL.GetLabResultStatusList(Session("HoCode"), Session("OutletCode"), dtfromDate, dtToDate, hdnWorkGroup.Value.Trim(), hdnIPOPtype.Value.Trim(), hdnResultType.Value.Trim(), hdnStatusDate.Value.Trim(), hdnNSCode.Value.Trim(), hdnPatientType.Value.Trim(), srchWorklistNo, srchSampleNo, srchpatientName, srchTest, srchBillNo, srchIPNo, patientNumber)
                 Dim newTable As New Table
                 newTable.Attributes.Add("border", "0")
                 newTable.Attributes.Add("Width", "100%")
@@ -146,8 +146,8 @@ Partial Class LR_WorkListHome
                     Dim i As Integer = 0
                     Dim newLegend As String = ""
                     Dim newResultLegend As String = ""
-                    Dim sampleNumClm As Integer = 0
-                    Dim sampleNumLegend As String = ""
+                    Dim sampleCounter As Integer = 0
+                    Dim prevSampleNo As String = ""
 
                     For Each ResRow As System.Data.DataRow In ResultTable.Rows
                         i += 1
@@ -179,9 +179,9 @@ Partial Class LR_WorkListHome
                             newTbleCell.Text = ResRow("smc_slno").ToString()
 
                             'CHECKING SAMPLE NUMBER REPEATING
-                            If sampleNumLegend <> ResRow("smc_slno").ToString() Then
-                                sampleNumLegend = ResRow("smc_slno").ToString()
-                                sampleNumClm += 1
+                            If prevSampleNo <> ResRow("smc_slno").ToString() Then
+                                prevSampleNo = ResRow("smc_slno").ToString()
+                                sampleCounter += 1
                             End If
 
                         Else
@@ -271,7 +271,6 @@ Partial Class LR_WorkListHome
                                 newLegend = "<div title='In Patient' style='width:18px;' class='IP Legend '>IP</div>"
                             End If
                         End If
-                        '---changes----
 
 
                         ' TSC_ENTERED	TSC_CHECKED	Status
@@ -298,26 +297,26 @@ Partial Class LR_WorkListHome
                             End If
                         End If
 
-                        Dim new_newLegend As String = ""
+                        Dim strLegendClass As String = ""
                         If Not (TSC_ENTERED) And Not (TSC_CHECKED) Then
                             Strstatus = "RP"
                             Strstatus_Desc = "Result Pending"
-                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(209, 0, 139))).ToString
-                            new_newLegend = " ResultPending"
+                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(209, 0, 139)))
+                            strLegendClass = " ResultPending"
                         ElseIf (TSC_ENTERED) And Not (TSC_CHECKED) Then
                             Strstatus = "VP"
                             Strstatus_Desc = "Verification Pending"
-                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(5, 148, 204))).ToString
+                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(5, 148, 204)))
                         ElseIf (TSC_ENTERED) And (TSC_CHECKED) Then
                             Strstatus = "VD"
                             Strstatus_Desc = "Verified"
-                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(255, 255, 255))).ToString
-                            new_newLegend = "Vrified"
+                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(255, 255, 255)))
+                            strLegendClass = "Vrified"
                         End If
 
                         If Len(Strstatus) > 0 And Len(Strstatus_Desc) > 0 Then
 
-                            newResultLegend = "<div style='background-color:" & Strstatus_Color & ";margin-left: 2px;' data-MainSubPdCode='" & HttpUtility.HtmlEncode(ResRow("tsc_pdcodesub").ToString()) & "' data-MainPdCode='" & HttpUtility.HtmlEncode(ResRow("pd_code").ToString()) & "' data-bmcSlno='" & HttpUtility.HtmlEncode(ResRow("bmc_slno").ToString()) & "' title='" & Strstatus_Desc & "' class='Reserved Legend " & new_newLegend & "'>" & Strstatus & "</div>"
+                            newResultLegend = "<div style='background-color:" & Strstatus_Color & ";margin-left: 2px;' data-MainSubPdCode='" & HttpUtility.HtmlEncode(ResRow("tsc_pdcodesub").ToString()) & "' data-MainPdCode='" & HttpUtility.HtmlEncode(ResRow("pd_code").ToString()) & "' data-bmcSlno='" & HttpUtility.HtmlEncode(ResRow("bmc_slno").ToString()) & "' title='" & Strstatus_Desc & "' class='Reserved Legend " & strLegendClass & "'>" & Strstatus & "</div>"
                         End If
 
                         newTbleCell = New TableCell
@@ -329,7 +328,6 @@ Partial Class LR_WorkListHome
                         newLC.Text = newResultLegend
                         newTbleCell.Controls.Add(newLC)
                         newTblerow.Cells.Add(newTbleCell)
-                        '---changes---
                         newTable.Controls.Add(newTblerow)
                     Next
                     PLHlist.Controls.Add(newTable)
@@ -360,7 +358,7 @@ Partial Class LR_WorkListHome
                         LBLstatus.Text += "VD : " & grdSlct.Length
                         LBLresultVerified.Text = grdSlct.Length
                         LBLstatus.Visible = False
-                        LBLsamples.Text = sampleNumClm
+                        LBLsamples.Text = sampleCounter
 
                     ElseIf Len(hdnClickedLabel.Value.Trim) > 0 Then
                         RunScript("$('span[id*=" + System.Web.HttpUtility.JavaScriptStringEncode(hdnClickedLabel.Value.Trim) + "').parent().css({ 'background-color': 'orange' });", False)
@@ -385,7 +383,7 @@ Partial Class LR_WorkListHome
                 RunScript("$('#BTNFinalPrint').show();", True)
                 WorkListStatus()
             ElseIf hidType.Value.Trim() = "PA" Then  'PENDING FOR ACCEPTANCE LIST
-                ResultTable = patbll.GetSamplePendingForAcceptenceDetls(Session("HoCode"), Session("OutletCode"), dtfromDate, dtToDate, hdnWorkGroup.Value.Trim(), hdnIPOPtype.Value.Trim(), hdnResultType.Value.Trim(), _
+                ResultTable = objLabResultBLL.GetSamplePendingForAcceptenceDetls(Session("HoCode"), Session("OutletCode"), dtfromDate, dtToDate, hdnWorkGroup.Value.Trim(), hdnIPOPtype.Value.Trim(), hdnResultType.Value.Trim(), _
                                                                         hdnStatusDate.Value.Trim(), hdnNSCode.Value.Trim(), hdnPatientType.Value.Trim(), srchWorklistNo, srchSampleNo, srchpatientName, srchTest, srchBillNo, srchIPNo, "SP", patientNumber)
                 Dim newTable As New Table
                 newTable.Attributes.Add("border", "0")
@@ -444,8 +442,8 @@ Partial Class LR_WorkListHome
                     Dim i As Integer = 0
                     Dim newLegend As String = ""
                     Dim newResultLegend As String = ""
-                    Dim sampleNumClm As Integer = 0
-                    Dim sampleNumLegend As String = ""
+                    Dim sampleCounter As Integer = 0
+                    Dim prevSampleNo As String = ""
                     For Each ResRow As System.Data.DataRow In ResultTable.Rows
                         i += 1
                         Dim newTblerow As New TableRow
@@ -470,9 +468,9 @@ Partial Class LR_WorkListHome
                             newTbleCell.Text = ResRow("smc_slno").ToString()
 
                             'CHECKING SAMPLE NUMBER REPEATING
-                            If sampleNumLegend <> ResRow("smc_slno").ToString() Then
-                                sampleNumLegend = ResRow("smc_slno").ToString()
-                                sampleNumClm += 1
+                            If prevSampleNo <> ResRow("smc_slno").ToString() Then
+                                prevSampleNo = ResRow("smc_slno").ToString()
+                                sampleCounter += 1
                             End If
                         Else
                             newTbleCell.Text = ""
@@ -554,7 +552,6 @@ Partial Class LR_WorkListHome
                                 newLegend = "<div title='In Patient' style='width:18px;' class='IP Legend'>IP</div>"
                             End If
                         End If
-                        '---changes----
 
 
                         ' TSC_ENTERED	TSC_CHECKED	Status
@@ -581,25 +578,25 @@ Partial Class LR_WorkListHome
                             End If
                         End If
 
-                        Dim new_newLegend As String = ""
+                        Dim strLegendClass As String = ""
                         If Not (TSC_ENTERED) And Not (TSC_CHECKED) Then
                             Strstatus = "RP"
                             Strstatus_Desc = "Result Pending"
-                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(209, 0, 139))).ToString
-                            new_newLegend = "ResultPending"
+                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(209, 0, 139)))
+                            strLegendClass = "ResultPending"
                         ElseIf (TSC_ENTERED) And Not (TSC_CHECKED) Then
                             Strstatus = "VP"
                             Strstatus_Desc = "Verification Pending"
-                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(5, 148, 204))).ToString
+                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(5, 148, 204)))
                         ElseIf (TSC_ENTERED) And (TSC_CHECKED) Then
                             Strstatus = "VD"
                             Strstatus_Desc = "Verified"
-                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(255, 255, 255))).ToString
+                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(255, 255, 255)))
                         End If
 
                         If Len(Strstatus) > 0 And Len(Strstatus_Desc) > 0 Then
 
-                            newResultLegend = "<div style='background-color:" & Strstatus_Color & ";margin-left: 2px;' title='" & Strstatus_Desc & "' class='Reserved Legend " & new_newLegend & "'>" & Strstatus & "</div>"
+                            newResultLegend = "<div style='background-color:" & Strstatus_Color & ";margin-left: 2px;' title='" & Strstatus_Desc & "' class='Reserved Legend " & strLegendClass & "'>" & Strstatus & "</div>"
                         End If
 
                         newTbleCell = New TableCell
@@ -611,7 +608,6 @@ Partial Class LR_WorkListHome
                         newLC.Text = newResultLegend
                         newTbleCell.Controls.Add(newLC)
                         newTblerow.Cells.Add(newTbleCell)
-                        '---changes---
 
 
                         newTable.Controls.Add(newTblerow)
@@ -644,7 +640,7 @@ Partial Class LR_WorkListHome
                         LBLstatus.Text += "VD : " & grdSlct.Length
                         LBLresultVerified.Text = grdSlct.Length
                         LBLstatus.Visible = False
-                        LBLsamples.Text = sampleNumClm
+                        LBLsamples.Text = sampleCounter
 
                     ElseIf Len(hdnClickedLabel.Value.Trim) > 0 Then
                         RunScript("$('span[id*=" + System.Web.HttpUtility.JavaScriptStringEncode(hdnClickedLabel.Value.Trim) + "').parent().css({ 'background-color': 'orange' });", False)
@@ -669,7 +665,7 @@ Partial Class LR_WorkListHome
                 RunScript("$('#BTNFinalPrint').hide();", True)
                 SamplePendForAcceptence()
             ElseIf hidType.Value.Trim() = "WP" Then  'PENDING FOR WORK LIST GENERATING
-                ResultTable = patbll.GetSamplePendingForAcceptenceDetls(Session("HoCode"), Session("OutletCode"), dtfromDate, dtToDate, hdnWorkGroup.Value.Trim(), hdnIPOPtype.Value.Trim(), hdnResultType.Value.Trim(), hdnStatusDate.Value.Trim(), hdnNSCode.Value.Trim(), hdnPatientType.Value.Trim(), _
+                ResultTable = objLabResultBLL.GetSamplePendingForAcceptenceDetls(Session("HoCode"), Session("OutletCode"), dtfromDate, dtToDate, hdnWorkGroup.Value.Trim(), hdnIPOPtype.Value.Trim(), hdnResultType.Value.Trim(), hdnStatusDate.Value.Trim(), hdnNSCode.Value.Trim(), hdnPatientType.Value.Trim(), _
                                                                                 srchWorklistNo, srchSampleNo, srchpatientName, srchTest, srchBillNo, srchIPNo, "WP", patientNumber)
                 Dim newTable As New Table
                 newTable.Attributes.Add("border", "0")
@@ -728,8 +724,8 @@ Partial Class LR_WorkListHome
                     Dim i As Integer = 0
                     Dim newLegend As String = ""
                     Dim newResultLegend As String = ""
-                    Dim sampleNumClm As Integer = 0
-                    Dim sampleNumLegend As String = ""
+                    Dim sampleCounter As Integer = 0
+                    Dim prevSampleNo As String = ""
                     For Each ResRow As System.Data.DataRow In ResultTable.Rows
                         i += 1
                         Dim newTblerow As New TableRow
@@ -752,9 +748,9 @@ Partial Class LR_WorkListHome
                         If Not IsDBNull(ResRow("smc_slno")) Then
                             newTbleCell.Text = ResRow("smc_slno").ToString()
                             'CHECKING SAMPLE NUMBER REPEATING
-                            If sampleNumLegend <> ResRow("smc_slno").ToString() Then
-                                sampleNumLegend = ResRow("smc_slno").ToString()
-                                sampleNumClm += 1
+                            If prevSampleNo <> ResRow("smc_slno").ToString() Then
+                                prevSampleNo = ResRow("smc_slno").ToString()
+                                sampleCounter += 1
                             End If
                         Else
                             newTbleCell.Text = ""
@@ -835,7 +831,6 @@ Partial Class LR_WorkListHome
                                 newLegend = "<div title='In Patient' style='width:18px;' class='IP Legend'>IP</div>"
                             End If
                         End If
-                        '---changes----
 
 
                         ' TSC_ENTERED	TSC_CHECKED	Status
@@ -862,25 +857,25 @@ Partial Class LR_WorkListHome
                             End If
                         End If
 
-                        Dim new_newLegend As String = ""
+                        Dim strLegendClass As String = ""
                         If Not (TSC_ENTERED) And Not (TSC_CHECKED) Then
                             Strstatus = "RP"
                             Strstatus_Desc = "Result Pending"
-                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(209, 0, 139))).ToString
-                            new_newLegend = " ResultPending"
+                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(209, 0, 139)))
+                            strLegendClass = " ResultPending"
                         ElseIf (TSC_ENTERED) And Not (TSC_CHECKED) Then
                             Strstatus = "VP"
                             Strstatus_Desc = "Verification Pending"
-                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(5, 148, 204))).ToString
+                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(5, 148, 204)))
                         ElseIf (TSC_ENTERED) And (TSC_CHECKED) Then
                             Strstatus = "VD"
                             Strstatus_Desc = "Verified"
-                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(255, 255, 255))).ToString
+                            Strstatus_Color = ColorTranslator.ToHtml(System.Drawing.ColorTranslator.FromWin32(RGB(255, 255, 255)))
                         End If
 
                         If Len(Strstatus) > 0 And Len(Strstatus_Desc) > 0 Then
 
-                            newResultLegend = "<div style='background-color:" & Strstatus_Color & ";margin-left: 2px;' title='" & Strstatus_Desc & "' class='Reserved Legend " & new_newLegend & "'>" & Strstatus & "</div>"
+                            newResultLegend = "<div style='background-color:" & Strstatus_Color & ";margin-left: 2px;' title='" & Strstatus_Desc & "' class='Reserved Legend " & strLegendClass & "'>" & Strstatus & "</div>"
                         End If
 
                         newTbleCell = New TableCell
@@ -892,7 +887,6 @@ Partial Class LR_WorkListHome
                         newLC.Text = newResultLegend
                         newTbleCell.Controls.Add(newLC)
                         newTblerow.Cells.Add(newTbleCell)
-                        '---changes---
 
 
                         newTable.Controls.Add(newTblerow)
@@ -925,7 +919,7 @@ Partial Class LR_WorkListHome
                         LBLstatus.Text += "VD : " & grdSlct.Length
                         LBLresultVerified.Text = grdSlct.Length
                         LBLstatus.Visible = False
-                        LBLsamples.Text = sampleNumClm
+                        LBLsamples.Text = sampleCounter
                     ElseIf Len(hdnClickedLabel.Value.Trim) > 0 Then
                         RunScript("$('span[id*=" + System.Web.HttpUtility.JavaScriptStringEncode(hdnClickedLabel.Value.Trim) + "').parent().css({ 'background-color': 'orange' });", False)
                         RunScript("$('span[id*=" + System.Web.HttpUtility.JavaScriptStringEncode(hdnClickedLabel.Value.Trim) + "').parent().next().css({ 'background-color': 'orange' });", False)

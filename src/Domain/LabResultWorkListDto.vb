@@ -23,17 +23,4 @@ Namespace Cylaza.Sysatro.CAS.Domain
         Public Property WorkNum As String
     End Class
 
-    ' Created by the page's LoadAjax beside LabResultBLL; no member of them is used there.
-    Public Class PAssessmentBLL
-    End Class
-
-    Public Class InvestigationBLL
-    End Class
-
-    Public Class InsuranceBLL
-    End Class
-
-    Public Class DoctorBLL
-    End Class
-
 End Namespace
